@@ -93,7 +93,7 @@ Public Class clsBundleArtikel
     Public ReadOnly Property LeistungsartText() As String
         Get
             Select Case m_Leistungsart
-                Case BundleLeistungsArt.Dienstleistung
+                Case BundleLeistungsArt.Dienstleitung
                     Return "Dienstleistung"
                 Case BundleLeistungsArt.Warenlieferung
                     Return "Warenlieferung"

@@ -77,7 +77,7 @@ Public Class clsEAN
             ' and 10 is mapped to 0 on the next line.
             lngQS = 10 - ((lngQS_ANDERE * 3) + (lngQS_UPC)) Mod 10
             If lngQS = 10 Then lngQS = 0
-            If Len(NR) = 13 And lngQS = Val(Right(NR, 1)) Then
+            If Len(NR) = 13 And CStr(lngQS) = Right(NR, 1) Then
                 blnSuccess = True
             Else
                 blnSuccess = False
@@ -352,8 +352,7 @@ Public Class clsEAN
             Return Me.Value
         Else
             NewNr = "978" & Me.Value
-            EAN_Ok(NewNr, PZ)
-            NewNr = Left(NewNr, 12) & PZ
+            If Not EAN_Ok(NewNr, PZ) Then NewNr = Left(NewNr, 12) & PZ
             Return NewNr
         End If
     End Function
@@ -368,8 +367,8 @@ Public Class clsEAN
         Dim extractNr As String
         If EAN_Ok(Me.Value, CharPrüfZiff) Then
             extractNr = Mid(Replace(Me.Value, "-", ""), 4, 10)
-            ISBN_Ok(extractNr, PZ)
-            Return Left(extractNr, 9) & PZ
+            If Not ISBN_Ok(extractNr, PZ) Then extractNr = Left(extractNr, 9) & PZ
+            Return extractNr
         ElseIf ISBN_Ok(Me.Value, CharPrüfZiff) Then
             Return Me.Value
         Else

@@ -206,7 +206,7 @@ Partial Public Module modArtikel
         Return True
     End Function
 
-    Public Function Modulo_11_Algorithm(ByVal NR As String, ByVal StrLen As Integer, ByVal StartGewicht As Integer, ByVal CalcPrüfziffer As String) As Boolean
+    Public Function Modulo_11_Algorithm(ByVal NR As String, ByVal StrLen As Integer, ByVal StartGewicht As Integer, ByRef CalcPrüfziffer As String) As Boolean
         Dim NrStr As String
         Dim I, summe As Integer
         Modulo_11_Algorithm = False     ' Vorbelegung

@@ -1,8 +1,16 @@
 Imports Belletra.BaseClient
+Imports System.Data.SqlClient
+Imports Vierbit.Basis
 
-Public Module modProgGlobals
+Partial Public Module modProgGlobals
     Public GlobalVar As System_GlobaleVariablen
+    Public ProgNo As Integer
+    Public intGewarnt As Integer
+    ''' <summary>
+    ''' Each search method in clsCDBib points this at its own connection before querying.
+    ''' </summary>
     Public objActiveConnection As SqlClient.SqlConnection
+    Public myHourglass As clsHourglass
     Public Const InitDatum As String = "01.01.1900"
 
 

@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 Imports System.Net
 
-Public Module modString
+Partial Public Module modString
 
     ''' <summary>
     ''' regexStr is a pattern, not literal text, and matches do not overlap: "a.b" with "." counts
@@ -106,6 +106,8 @@ Public Module modString
     End Function
 
     ''' <summary>
+    ''' destFile is a full file path. DownloadPicture_VLB builds it from the cover path and the
+    ''' ISBN.
     ''' Errors are swallowed, so a missing destFile is the only sign of failure. An empty download
     ''' is deleted so that no zero-byte file is left at destFile.
     ''' </summary>

@@ -335,4 +335,21 @@ Namespace vva_ola
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' The availability state of a LieferbarkeitsMeldung; the reply's meldetext says it in words.
+    ''' </summary>
+    <System.SerializableAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.0.30319.18054"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://ola")>  _
+    Public Class Lieferbarkeit
+    End Class
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.17929")>  _
+    Public Delegate Sub einzelTitelCompletedEventHandler(ByVal sender As Object, ByVal e As einzelTitelCompletedEventArgs)
+
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.17929")>  _
+    Public Delegate Sub auftragCompletedEventHandler(ByVal sender As Object, ByVal e As auftragCompletedEventArgs)
 End Namespace
