@@ -1,0 +1,70 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports Xunit
+
+''' <summary>
+''' Starts the SQL Server stand-in on a free port with a fresh database file (schema and the
+''' example shop's data) for the tests of the "Shop" collection.
+''' </summary>
+Public Class Stellvertreter
+    Implements IDisposable
+
+    Public ReadOnly ConString As String
+    Private ReadOnly Prozesse As New List(Of Process)
+
+    Public Sub New()
+        Dim Wurzel = AppDomain.CurrentDomain.BaseDirectory
+        While Not File.Exists(Path.Combine(Wurzel, "LiBraSBiblio.sln"))
+            Wurzel = Path.GetDirectoryName(Wurzel.TrimEnd(Path.DirectorySeparatorChar))
+        End While
+        Dim Datei = Path.Combine(Path.GetTempPath(), "shop-" & Guid.NewGuid().ToString("N") & ".db")
+        Dim SqlPort = Starten("SqlServer.exe", """{0}"" """ & Datei & """ """ & Path.Combine(Wurzel, "src", "Schema", "Shop.sql") & """ """ & Path.Combine(Wurzel, "stubs", "SqlServer", "Beispieldaten.sql") & """")
+        ConString = "Data Source=127.0.0.1," & SqlPort & ";Initial Catalog=Shop;User ID=sa;Password=shop;Pooling=false"
+    End Sub
+
+    ''' <summary>Starts a stand-in under Mono on a free port and waits until it accepts.</summary>
+    Private Function Starten(ByVal Exe As String, ByVal Argumente As String) As Integer
+        Dim L As New TcpListener(IPAddress.Loopback, 0)
+        L.Start()
+        Dim Port = CType(L.LocalEndpoint, IPEndPoint).Port
+        L.Stop()
+        Dim P = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Exe) & """ " & String.Format(Argumente, Port)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Prozesse.Add(P)
+        P.StandardOutput.ReadLine()
+        Return Port
+    End Function
+
+    Public Function Neu(ByVal ProgID As String) As clsCDBib
+        Dim Bib As New clsCDBib
+        Bib.SetConnectString(ConString)
+        Bib.ProgID = ProgID
+        Return Bib
+    End Function
+
+    Public Function Wert(ByVal Sql As String) As Object
+        Using Con As New SqlConnection(ConString)
+            Con.Open()
+            Return New SqlCommand(Sql, Con).ExecuteScalar()
+        End Using
+    End Function
+
+    Public Sub Ausfuehren(ByVal Sql As String)
+        Using Con As New SqlConnection(ConString)
+            Con.Open()
+            Call New SqlCommand(Sql, Con).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each P In Prozesse
+            If Not P.HasExited Then P.Kill()
+        Next
+    End Sub
+End Class
+
+<CollectionDefinition("Shop")>
+Public Class ShopSammlung
+    Implements ICollectionFixture(Of Stellvertreter)
+End Class
