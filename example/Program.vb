@@ -4,11 +4,15 @@
 ' The single argument Form2 opens the manual test window instead.
 Imports System.Configuration
 Imports System.Data.SqlClient
+Imports System.Globalization
 Imports System.Windows.Forms
 
 Module Program
 
     Function Main(ByVal args() As String) As Integer
+        ' The library reads prices as the shop's German Windows does.
+        CultureInfo.DefaultThreadCurrentCulture = New CultureInfo("de-DE")
+        Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture
         If args.Length = 1 AndAlso args(0) = "Form2" Then
             Application.Run(New Form2)
             Return 0

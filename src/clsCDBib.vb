@@ -50,7 +50,7 @@ Public Class clsCDBib
     ''' "978-3-16-148410-0" is saved as 9783161484100.jpg in the cover path.
     ''' </summary>
     Public Function DownloadPicture_VLB(ByVal ISBN) As Boolean
-        DownloadPicture(New Uri("http://vlb.bvdep.com/image.asp?ISBN=" & Replace(ISBN, "-", "") & "&Size=M"), getCoverPath() & Replace(ISBN, "-", "") & ".jpg")
+        DownloadPicture(New Uri(My.Settings.LiBraSBiblio_VLB_CoverUrl & "?ISBN=" & Replace(ISBN, "-", "") & "&Size=M"), getCoverPath() & Replace(ISBN, "-", "") & ".jpg")
     End Function
     ''' <summary>
     ''' Trusted uses Windows authentication and ignores User and Pwd.

@@ -42,9 +42,9 @@ Public Class clsKNVAPI
         bb.ReaderQuotas.MaxStringContentLength = 10 * 1024 * 1024
         bb.ReaderQuotas.MaxBytesPerRead = 4096
         bb.ReaderQuotas.MaxNameTableCharCount = 16384
-        ' The endpoint is https, and BasicHttpBinding rejects an https address unless the security
-        ' mode is Transport.
-        bb.Security.Mode = BasicHttpSecurityMode.Transport
+        ' BasicHttpBinding rejects an https address unless the security mode is Transport, and an
+        ' http address unless it is None.
+        bb.Security.Mode = If(kNVwEB.Endpoint.Address.Uri.Scheme = "https", BasicHttpSecurityMode.Transport, BasicHttpSecurityMode.None)
         bb.CloseTimeout = New TimeSpan(0, 1, 0)
         bb.OpenTimeout = New TimeSpan(0, 1, 0)
         bb.ReceiveTimeout = New TimeSpan(0, 10, 0)
@@ -65,7 +65,7 @@ Public Class clsKNVAPI
     End Function
 
     Private Function getEndpoint() As EndpointAddress
-        Dim eP As New EndpointAddress("https://ws.pcbis.de/knv-2.0/services/KNVWebService.KNVSoap11EndPoint/")
+        Dim eP As New EndpointAddress(My.Settings.LiBraSBiblio_KNV_Endpoint)
         Return eP
     End Function
     ''' <summary>

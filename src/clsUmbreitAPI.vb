@@ -32,7 +32,7 @@ Public Class clsUmbreitAPI
         Dim strFehler As String = ""
 
         Try
-            strHTML1 = "http://www.umbreitkatalog.de/bibcgi/ubit_http_latest.dll/Login?anmeldename=" & WebLogin & "&passwort=" & WebPwd
+            strHTML1 = My.Settings.LiBraSBiblio_Umbreit_BaseUrl & "Login?anmeldename=" & WebLogin & "&passwort=" & WebPwd
             strAbfrage = getNetResult(strHTML1, 5000)
 
             Return strAbfrage
@@ -117,7 +117,7 @@ Public Class clsUmbreitAPI
         Dim strFehler As String = ""
 
         Try
-            strAbfrage = "http://www.umbreitkatalog.de/bibcgi/ubit_http_latest.dll/getpageex?anmeldename=" & WebLogin & "&passwort=" & WebPwd & "&count=2&MitBild=1&offset=0&Such_isbn=" & Replace(ISBN, "-", "")
+            strAbfrage = My.Settings.LiBraSBiblio_Umbreit_BaseUrl & "getpageex?anmeldename=" & WebLogin & "&passwort=" & WebPwd & "&count=2&MitBild=1&offset=0&Such_isbn=" & Replace(ISBN, "-", "")
 
             Try
                 ' A WebRequest is constructed, Löschen ersetzte Umlaute bereits
@@ -292,7 +292,7 @@ Public Class clsUmbreitAPI
         If Not UmbreitSession = "" Then
             Try
                 If Not EAN = "" Then
-                    strAbfrage = "http://www.umbreitkatalog.de/bibcgi/ubit_http_latest.dll/getText?session_id=" & UmbreitSession & "&isbn=" & Replace(EAN, "-", "")
+                    strAbfrage = My.Settings.LiBraSBiblio_Umbreit_BaseUrl & "getText?session_id=" & UmbreitSession & "&isbn=" & Replace(EAN, "-", "")
                 End If
                 strDaten = nz(UmlauteErsetzen(getNetResult(strAbfrage, 5000)), "")
 

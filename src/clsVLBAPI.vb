@@ -67,7 +67,7 @@ Public Class clsVLBAPI
         Dim byteArray() As Byte = getLoginPost()
 
         Try
-            url = "https://" & strBaseURL & "/api/v1/" & getFunction(VlbFunction.Login)
+            url = strBaseURL & "/api/v1/" & getFunction(VlbFunction.Login)
 
             Try
                 'Request erzeugen
@@ -168,7 +168,7 @@ Public Class clsVLBAPI
         Dim back As String = ""
         Dim s As Stream
 
-        url = "https://" & strBaseURL & "/api/v1/" & getFunction(VlbFunction.Logout)
+        url = strBaseURL & "/api/v1/" & getFunction(VlbFunction.Logout)
 
         Try
             'Request erzeugen
@@ -204,7 +204,7 @@ Public Class clsVLBAPI
         Return VLB_WebService_Login()
     End Function
 
-    Private strBaseURL As String = "api.vlb.de"
+    Private strBaseURL As String = My.Settings.LiBraSBiblio_VLB_BaseUrl
 
 #Region "Search"
 
@@ -239,7 +239,7 @@ Public Class clsVLBAPI
 
                 Try
                     Dim json_serializer As New JavaScriptSerializer()
-                    GefundeneTitelObject = json_serializer.Deserialize(Of Object)(GefundeneTitel)
+                    GefundeneTitelObject = JsonArrays(json_serializer.Deserialize(Of Object)(GefundeneTitel))
                     json_serializer = Nothing
 
                     intANzahlgefunden = CInt(GefundeneTitelObject("totalElements"))
@@ -629,7 +629,7 @@ Public Class clsVLBAPI
             If GefundeneTitel <> "" Then
 
                 Dim json_serializer As New JavaScriptSerializer
-                Dim GefundeneTitelObject As Object = json_serializer.Deserialize(Of Object)(GefundeneTitel)
+                Dim GefundeneTitelObject As Object = JsonArrays(json_serializer.Deserialize(Of Object)(GefundeneTitel))
                 json_serializer = Nothing
                 Return GefundeneTitelObject
             End If
@@ -651,7 +651,7 @@ Public Class clsVLBAPI
                     response = getSearchResult(VlbFunction.Media, artikel.VLBID)
 
                     json_serializer = New JavaScriptSerializer()
-                    resultObject = json_serializer.Deserialize(Of Object)(response)
+                    resultObject = JsonArrays(json_serializer.Deserialize(Of Object)(response))
                     If Not resultObject Is Nothing Then
                         For i As Integer = 0 To resultObject.length - 1
                             If Not resultObject(i)("type") Is Nothing AndAlso Not resultObject(i)("url") Is Nothing Then
@@ -672,6 +672,19 @@ Public Class clsVLBAPI
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' Mono's JavaScriptSerializer gives JSON arrays as ArrayList, the .NET Framework's as Object(),
+    ''' which the reading code expects (Length, assignment to Object()).
+    ''' </summary>
+    Private Shared Function JsonArrays(ByVal Wert As Object) As Object
+        If TypeOf Wert Is ArrayList Then Return CType(Wert, ArrayList).ToArray().Select(AddressOf JsonArrays).ToArray()
+        If TypeOf Wert Is Dictionary(Of String, Object) Then
+            Dim D = CType(Wert, Dictionary(Of String, Object))
+            For Each K In D.Keys.ToList() : D(K) = JsonArrays(D(K)) : Next
+        End If
+        Return Wert
+    End Function
 
     Public Function GetPublisherData(ByVal VerlagID As String) As clsBaseLiBraSAdresse
         Dim AdrVerlag As New clsBaseLiBraSAdresse
@@ -704,7 +717,7 @@ Public Class clsVLBAPI
         Dim back As String = ""
         Dim s As Stream
 
-        url = "https://" & strBaseURL & "/api/v1/"
+        url = strBaseURL & "/api/v1/"
         ' Detail and media requests put the id in the path, and all other requests get wRequest as
         ' a query string, e.g. "/api/v1/products?page=1&size=2&...".
         Select Case wfunction

@@ -51,6 +51,50 @@ Namespace My
                 Return CType(Me("LiBraSBiblio_vva_ola_LieferbarkeitsService"), String)
             End Get
         End Property
+        ''' <summary>
+        ''' The KNV web service endpoint (clsKNVAPI); an http address runs without transport security.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("https://ws.pcbis.de/knv-2.0/services/KNVWebService.KNVSoap11EndPoint/")>
+        Public ReadOnly Property LiBraSBiblio_KNV_Endpoint() As String
+            Get
+                Return CType(Me("LiBraSBiblio_KNV_Endpoint"), String)
+            End Get
+        End Property
+        ''' <summary>
+        ''' Scheme and host of the VLB REST API (clsVLBAPI), followed by /api/v1/.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("https://api.vlb.de")>
+        Public ReadOnly Property LiBraSBiblio_VLB_BaseUrl() As String
+            Get
+                Return CType(Me("LiBraSBiblio_VLB_BaseUrl"), String)
+            End Get
+        End Property
+        ''' <summary>
+        ''' The VLB cover address of DownloadPicture_VLB, followed by ?ISBN=…&amp;Size=M.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("http://vlb.bvdep.com/image.asp")>
+        Public ReadOnly Property LiBraSBiblio_VLB_CoverUrl() As String
+            Get
+                Return CType(Me("LiBraSBiblio_VLB_CoverUrl"), String)
+            End Get
+        End Property
+        ''' <summary>
+        ''' The Umbreit catalogue (clsUmbreitAPI), followed by Login, getpageex or getText.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("http://www.umbreitkatalog.de/bibcgi/ubit_http_latest.dll/")>
+        Public ReadOnly Property LiBraSBiblio_Umbreit_BaseUrl() As String
+            Get
+                Return CType(Me("LiBraSBiblio_Umbreit_BaseUrl"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 

@@ -50,6 +50,7 @@ Public Class Datenbank
                     Dim E = Anweisung(A.Trim(), P, S, Liste)
                     If E IsNot Nothing Then Liste.Add(E)
                 Catch ex As Exception
+                    Console.Error.WriteLine("Error: " & ex.Message & " in: " & A)
                     Liste.Add(New Ergebnis With {.Fehler = ex.Message})
                     Exit For
                 End Try
