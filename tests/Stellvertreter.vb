@@ -22,7 +22,21 @@ Public Class Stellvertreter
         Dim Datei = Path.Combine(Path.GetTempPath(), "shop-" & Guid.NewGuid().ToString("N") & ".db")
         Dim SqlPort = Starten("SqlServer.exe", """{0}"" """ & Datei & """ """ & Path.Combine(Wurzel, "src", "Schema", "Shop.sql") & """ """ & Path.Combine(Wurzel, "stubs", "SqlServer", "Beispieldaten.sql") & """")
         ConString = "Data Source=127.0.0.1," & SqlPort & ";Initial Catalog=Shop;User ID=sa;Password=shop;Pooling=false"
+        Basis = "http://127.0.0.1:" & Starten("Kataloge.exe", "{0} """ & Path.Combine(Wurzel, "stubs", "Kataloge", "Katalog.xml") & """")
+        ' The library's address settings, as a host's configuration file would set them.
+        Dim Einstellungen = CType(GetType(clsCDBib).Assembly.GetType("LiBraSBiblio.My.MySettings").GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)
+        For Each E In {"Libri_Katalog|/libri", "vva_ola_LieferbarkeitsService|/vva", "KNV_Endpoint|/knv", "VLB_BaseUrl|/vlb", "VLB_CoverUrl|/vlbcover", "Umbreit_BaseUrl|/umbreit/"}
+            Einstellungen("LiBraSBiblio_" & E.Split("|"c)(0)) = Basis & E.Split("|"c)(1)
+        Next
+        ' The library reads prices as the shop's German Windows does.
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("de-DE")
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.DefaultThreadCurrentCulture
+        CoverPfad = Path.Combine(Path.GetTempPath(), "cover-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(CoverPfad)
     End Sub
+
+    Public ReadOnly Basis As String
+    Public ReadOnly CoverPfad As String
 
     ''' <summary>Starts a stand-in under Mono on a free port and waits until it accepts.</summary>
     Private Function Starten(ByVal Exe As String, ByVal Argumente As String) As Integer
@@ -67,4 +81,25 @@ End Class
 <CollectionDefinition("Shop")>
 Public Class ShopSammlung
     Implements ICollectionFixture(Of Stellvertreter)
+End Class
+
+''' <summary>
+''' Closes the message boxes the code opens on the calling thread (the modal loop runs this
+''' timer) and keeps their texts, so that no test leaves one open.
+''' </summary>
+Public Class Meldungen
+    Implements IDisposable
+    Public ReadOnly Texte As New List(Of String)
+    Private WithEvents Uhr As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+
+    Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
+        For Each F In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+            Texte.Add(CStr(F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F)))
+            F.Close()
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Uhr.Dispose()
+    End Sub
 End Class
