@@ -10,6 +10,9 @@ Imports System.Windows.Forms
 Module Program
 
     Function Main(ByVal args() As String) As Integer
+        ' Mono's WCF completes a call through the thread's synchronization context, which a
+        ' window's context only serves from a message loop: the host keeps the default context.
+        WindowsFormsSynchronizationContext.AutoInstall = False
         ' The library reads prices as the shop's German Windows does.
         CultureInfo.DefaultThreadCurrentCulture = New CultureInfo("de-DE")
         Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture

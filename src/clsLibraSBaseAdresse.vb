@@ -57,10 +57,9 @@ Public Class clsLibraSBaseAdresse
             objDR = objDS.Tables(0).Rows(0)
             For Each objColumn In objDR.Table.Columns
                 ' ToString turns a DBNull column into an empty string, so every loaded parameter
-                ' holds a string until the command converts it to its SqlDbType on execution. Each
-                ' column must map to a registered parameter; for an unmatched column the lookup
-                ' yields Nothing.
-                objCmdAkt.Parameters(GetParameterNameFromFieldName(objColumn.ColumnName)).Value = objDR.Item(objColumn.ColumnName).ToString
+                ' holds a string until the command converts it to its SqlDbType on execution. A
+                ' column without a registered parameter, such as AdressID, is not loaded.
+                If GetParameterNameFromFieldName(objColumn.ColumnName) IsNot Nothing Then objCmdAkt.Parameters(GetParameterNameFromFieldName(objColumn.ColumnName)).Value = objDR.Item(objColumn.ColumnName).ToString
             Next
             objDR = Nothing
             objDS = Nothing
@@ -82,6 +81,7 @@ Public Class clsLibraSBaseAdresse
     ''' </summary>
     Sub SaveToDatabase()
         Try
+            objCmdAkt.Connection = objActiveConnection
             objCmdAkt.ExecuteNonQuery()
         Catch ex As Exception
             MsgBox(ex.Message)

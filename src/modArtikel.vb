@@ -116,7 +116,7 @@ Partial Public Module modArtikel
         Dim objCol As New Collection
         Dim I As Int16
 
-        For I = 1 To Vb.UBound(Werte)
+        For I = 0 To Vb.UBound(Werte)
             objCol.Add(Werte(I))
         Next I
         Return objCol

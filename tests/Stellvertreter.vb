@@ -28,6 +28,9 @@ Public Class Stellvertreter
         For Each E In {"Libri_Katalog|/libri", "vva_ola_LieferbarkeitsService|/vva", "KNV_Endpoint|/knv", "VLB_BaseUrl|/vlb", "VLB_CoverUrl|/vlbcover", "Umbreit_BaseUrl|/umbreit/"}
             Einstellungen("LiBraSBiblio_" & E.Split("|"c)(0)) = Basis & E.Split("|"c)(1)
         Next
+        ' As the example: Mono's WCF completes a call through the thread's synchronization
+        ' context, which a window's context only serves from a message loop.
+        System.Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = False
         ' The library reads prices as the shop's German Windows does.
         Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("de-DE")
         Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.DefaultThreadCurrentCulture
@@ -47,10 +50,13 @@ Public Class Stellvertreter
         Dim P = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Exe) & """ " & String.Format(Argumente, Port)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Prozesse.Add(P)
         P.StandardOutput.ReadLine()
+        Threading.Tasks.Task.Run(Function() P.StandardOutput.ReadToEnd())
         Return Port
     End Function
 
+    ''' <summary>A new clsCDBib as a freshly started host creates it.</summary>
     Public Function Neu(ByVal ProgID As String) As clsCDBib
+        ReleaseGlobals()
         Dim Bib As New clsCDBib
         Bib.SetConnectString(ConString)
         Bib.ProgID = ProgID

@@ -76,7 +76,8 @@ Public Class Datenbank
             End If
         Next
         Liste.Add(Batch.Substring(Start))
-        Return Liste.Where(Function(x) x.Trim() <> "").ToList()
+        ' SqlClient appends "SET FMTONLY OFF" to a key-information query without a semicolon.
+        Return Liste.SelectMany(Function(x) Regex.Split(x, "\s+(?=SET\s+(?:FMTONLY|NO_BROWSETABLE)\s+O)", RegexOptions.IgnoreCase)).Where(Function(x) x.Trim() <> "").ToList()
     End Function
 
     Private Function Anweisung(ByVal A As String, ByVal P As Dictionary(Of String, Object), ByVal S As Sitzung, ByVal Liste As List(Of Ergebnis)) As Ergebnis
@@ -231,7 +232,7 @@ End Class
 Public Class FnGetDate
     Inherits SqliteFunction
     Public Overrides Function Invoke(ByVal args() As Object) As Object
-        Return Date.Now.ToString("yyyy-MM-dd HH:mm:ss")
+        Return (Date.Now - New Date(1900, 1, 1)).TotalDays
     End Function
 End Class
 

@@ -253,7 +253,7 @@ Public Class Sitzung
                 Dim B = R.ReadBytes(n)
                 If Typ = &H28 OrElse Typ = &H2A Then
                     Dim Tage = B(n - 3) + B(n - 2) * 256 + B(n - 1) * 65536
-                    Return New Date(1, 1, 1).AddDays(Tage).ToString("yyyy-MM-dd HH:mm:ss")
+                    Return (New Date(1, 1, 1).AddDays(Tage) - New Date(1900, 1, 1)).TotalDays
                 End If
                 Return DBNull.Value
             Case &HE7, &HEF, &HA7, &HAF, &HA5, &HAD
@@ -290,8 +290,9 @@ Public Class Sitzung
         End Select
     End Function
 
-    Private Shared Function Datum(ByVal Tage As Integer, ByVal Ticks As UInteger) As String
-        Return New Date(1900, 1, 1).AddDays(Tage).AddMilliseconds(Ticks * 10 / 3).ToString("yyyy-MM-dd HH:mm:ss")
+    ''' <summary>A datetime is kept as SQL Server counts it: days since 1900-01-01.</summary>
+    Private Shared Function Datum(ByVal Tage As Integer, ByVal Ticks As UInteger) As Double
+        Return Tage + Ticks / 25920000.0
     End Function
 
     Private Shared Sub Done(ByVal T As TokenSchreiber, ByVal Token As Integer, ByVal Status As Integer, ByVal Befehl As Integer, ByVal Anzahl As Long)
@@ -334,7 +335,7 @@ Public Class Sitzung
         T.B(&H81) : T.U16(E.Spalten.Count)
         For Each S In E.Spalten
             T.I32(0)
-            T.U16(If(S.IstIdentitaet, &H10, &H5))
+            T.U16(If(S.IstIdentitaet, &H10, &H9))
             Select Case S.Typ
                 Case "int" : T.B(&H26) : T.B(4)
                 Case "bigint" : T.B(&H26) : T.B(8)
@@ -347,7 +348,7 @@ Public Class Sitzung
             End Select
             T.BText(S.Name)
         Next
-        If Browse AndAlso E.Tabelle IsNot Nothing Then
+        If E.Tabelle IsNot Nothing Then
             T.MitLaenge(&HA4, Sub(x)
                                   x.B(1) : x.UsText(E.Tabelle)
                               End Sub)
@@ -379,6 +380,7 @@ Public Class Sitzung
                 If Leer Then T.B(0) Else T.B(8) : T.F64(Convert.ToDouble(V, Globalization.CultureInfo.InvariantCulture))
             Case "datetime"
                 Dim D As Date
+                If TypeOf V Is Long OrElse TypeOf V Is Double Then V = New Date(1900, 1, 1).AddMilliseconds(Math.Round(CDbl(V) * 86400000)).ToString("yyyy-MM-dd HH:mm:ss.fff")
                 If Leer OrElse Not Date.TryParseExact(CStr(V).Trim(), {"yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd HH:mm:ss.fff", "yyyy-MM-dd", "dd.MM.yyyy", "dd.MM.yyyy HH:mm:ss"},
                                                       Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, D) Then
                     T.B(0) : Return
