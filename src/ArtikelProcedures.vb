@@ -12,7 +12,7 @@ Public Class ArtikelProcedures
 
             .Add(ArrayToCollection("Artikel_Wareneingang", _
                                    "PROCEDURE", _
-                                   "Artikel_Wareneingang @ProgID varchar(20), @ELSID int) AS EXTERNAL NAME Artikelfunc.LiBraSBiblio.Artikel_Wareneingang"))
+                                   "Artikel_Wareneingang @ProgID varchar(20), @ELSID int AS EXTERNAL NAME Artikelfunc.LiBraSBiblio.Artikel_Wareneingang"))
 
         End With
 
@@ -46,8 +46,7 @@ Public Class ArtikelProcedures
             Try
                 objItmList = objList.Item(i)
 
-                objCmd.CommandText = "CREATE " & objItmList.item(2) & " " & objItmList.item(3) & _
-                            " " & objItmList.item(4)
+                objCmd.CommandText = "CREATE " & objItmList.item(2) & " " & objItmList.item(3)
                 objCmd.ExecuteNonQuery()
 
                 objItmList = Nothing
@@ -80,7 +79,7 @@ Public Class ArtikelProcedures
         ' stop the remaining ones.
         For lngCnt = 1 To objList.Count
             Try
-                objCmd.CommandText = "DROP " & objList.Item(lngCnt).Item(2)
+                objCmd.CommandText = "DROP " & objList.Item(lngCnt).Item(2) & " " & objList.Item(lngCnt).Item(1)
                 objCmd.ExecuteNonQuery()
 
             Catch e As Exception
@@ -160,9 +159,9 @@ Public Class ArtikelProcedures
                 vlbAPI.OpenDatabase()
 
                 'Alle ISBN einlesen und bearbeiten
-                rsISBN = OpenRecordset("SELECT * FROM Artikel_ISBNStapel", connSql)
+                rsISBN = OpenRecordset("SELECT * FROM Artikel_ISBN_Stapel", connSql)
 
-                ' Artikel_ISBNStapel is read without a ProgID filter, so every row in it is
+                ' Artikel_ISBN_Stapel is read without a ProgID filter, so every row in it is
                 ' searched in each source.
                 For Each rowISBN In rsISBN.Tables(0).Rows
                     vlbAPI.SearchISBN(rowISBN("ISBN").ToString, True, False, True)

@@ -39,6 +39,8 @@ Public Class Stellvertreter
     End Sub
 
     Public ReadOnly Basis As String
+    ''' <summary>What the stand-ins print while they run.</summary>
+    Public ReadOnly Ausgabe As New List(Of String)
     Public ReadOnly CoverPfad As String
 
     ''' <summary>Starts a stand-in under Mono on a free port and waits until it accepts.</summary>
@@ -50,7 +52,15 @@ Public Class Stellvertreter
         Dim P = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Exe) & """ " & String.Format(Argumente, Port)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Prozesse.Add(P)
         P.StandardOutput.ReadLine()
-        Threading.Tasks.Task.Run(Function() P.StandardOutput.ReadToEnd())
+        Threading.Tasks.Task.Run(Sub()
+                                     Dim Zeile = P.StandardOutput.ReadLine()
+                                     While Zeile IsNot Nothing
+                                         SyncLock Ausgabe
+                                             Ausgabe.Add(Zeile)
+                                         End SyncLock
+                                         Zeile = P.StandardOutput.ReadLine()
+                                     End While
+                                 End Sub)
         Return Port
     End Function
 
@@ -61,6 +71,12 @@ Public Class Stellvertreter
         Bib.SetConnectString(ConString)
         Bib.ProgID = ProgID
         Return Bib
+    End Function
+
+    Public Function Gemeldet(ByVal Text As String) As Boolean
+        SyncLock Ausgabe
+            Return Ausgabe.Contains(Text)
+        End SyncLock
     End Function
 
     Public Function Wert(ByVal Sql As String) As Object

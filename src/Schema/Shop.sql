@@ -334,6 +334,12 @@ CREATE TABLE Adressen (
     zuHänden varchar(30) NULL
 )
 GO
+CREATE TABLE TMPArtikelWareneingang (
+    ID int IDENTITY(1,1) PRIMARY KEY,
+    ProgID varchar(30) NOT NULL,
+    ELSID int NOT NULL
+)
+GO
 CREATE VIEW SArtikel_Suche AS
 SELECT Artikel.*, Artikel.ISBN AS EAN FROM Artikel
 UNION ALL

@@ -193,14 +193,15 @@ Module Program
                 Dim Zeile As New OLAResponseRecordType With {.Meldenummer = 1}
                 If t IsNot Nothing Then
                     SyncLock Sperre
-                        Dim Bestand = CInt(t.@Bestand)
+                        ' A cancellation puts the quantity back first, an order takes what it gets.
+                        Dim Bestand = CInt(t.@Bestand) + If(Req.OLA.Art = "Bestellstorno", CInt(Item.Menge), 0)
                         Zeile.Lieferbaremenge = CInt(Math.Min(CLng(Item.Menge), Bestand))
                         Zeile.Meldenummer = If(Bestand > 0, 0, CInt(t.@Meldenummer))
-                        If Req.OLA.Art = "Bestellung" Then t.@Bestand = CStr(Bestand - Zeile.Lieferbaremenge)
-                        If Req.OLA.Art = "Bestellstorno" Then t.@Bestand = CStr(Bestand + CInt(Item.Menge))
+                        t.@Bestand = CStr(Bestand - If(Req.OLA.Art = "Bestellung", Zeile.Lieferbaremenge, 0))
                     End SyncLock
                 End If
                 Zeilen.Add(Zeile)
+                Console.WriteLine("OLA " & Req.OLA.Art & " " & If(Item.Bestellnummer.EAN, Item.Bestellnummer.ISBN) & " VKN " & Req.LoginInfo.VKN & ": " & Zeile.Lieferbaremenge & ";" & Zeile.Meldenummer)
             Next
             Res.OLAResponse = New OLAResponseType With {.Art = Req.OLA.Art, .OLAResponseRecord = Zeilen.ToArray()}
         End If
@@ -324,6 +325,7 @@ Module Program
                               For Each E In Auftrag.Elements().Where(Function(x) x.Name.LocalName = "einzelTitel")
                                   Dim Nummer = E.Elements().First(Function(x) x.Name.LocalName = "artikelnummer").Value
                                   Dim t = Finden(Nummer)
+                                  Console.WriteLine("VVA auftrag " & Nummer & ": " & If(t Is Nothing, "unbekannt", t.@Bestand))
                                   w.WriteStartElement("retTitel", "http://ola")
                                   w.WriteElementString("positionsnummer", "http://ola", E.Elements().First(Function(x) x.Name.LocalName = "positionsnummer").Value)
                                   w.WriteElementString("artikelnummer", "http://ola", Nummer)
