@@ -143,18 +143,21 @@ Module Program
 
     ''' <summary>The serializer WCF uses for a wrapped message contract with XmlSerializerFormat.</summary>
     Private Function Nachricht(ByVal T As Type, ByVal Wrapper As String) As XmlSerializer
-        Dim Felder = T.GetFields().Where(Function(f) f.GetCustomAttributes(GetType(MessageBodyMemberAttribute), False).Any()).
-            OrderBy(Function(f) CType(f.GetCustomAttributes(GetType(MessageBodyMemberAttribute), False)(0), MessageBodyMemberAttribute).Order).ToList()
-        Dim Mitglieder = Felder.Select(Function(f) New XmlReflectionMember With {.MemberName = f.Name, .MemberType = f.FieldType, .XmlAttributes = New XmlAttributes(f)}).ToArray()
+        Dim Mitglieder = Rumpffelder(T).Select(Function(f) New XmlReflectionMember With {.MemberName = f.Name, .MemberType = f.FieldType, .XmlAttributes = New XmlAttributes(f)}).ToArray()
         Dim Abbildung = New XmlReflectionImporter().ImportMembersMapping(Wrapper, KnvNs, Mitglieder, True)
         Return XmlSerializer.FromMappings({Abbildung})(0)
+    End Function
+
+    ''' <summary>The body members of a message contract in their order.</summary>
+    Private Function Rumpffelder(ByVal T As Type) As List(Of Reflection.FieldInfo)
+        Return T.GetFields().Where(Function(f) f.GetCustomAttributes(GetType(MessageBodyMemberAttribute), False).Any()).
+            OrderBy(Function(f) CType(f.GetCustomAttributes(GetType(MessageBodyMemberAttribute), False)(0), MessageBodyMemberAttribute).Order).ToList()
     End Function
 #End Region
 
 #Region "KNV"
     Private Function Knv(ByVal Strom As Stream, ByVal Basis As String) As Byte()
-        Dim Felder = GetType(WSCallRequest).GetFields().Where(Function(f) f.GetCustomAttributes(GetType(MessageBodyMemberAttribute), False).Any()).
-            OrderBy(Function(f) CType(f.GetCustomAttributes(GetType(MessageBodyMemberAttribute), False)(0), MessageBodyMemberAttribute).Order).ToList()
+        Dim Felder = Rumpffelder(GetType(WSCallRequest))
         Dim Werte = CType(Nachricht(GetType(WSCallRequest), "wscallParam").Deserialize(SoapBody(Strom).CreateReader()), Object())
         Dim Req As New WSCallRequest
         For i = 0 To Felder.Count - 1 : Felder(i).SetValue(Req, Werte(i)) : Next
@@ -216,9 +219,7 @@ Module Program
     End Function
 
     Private Function KnvAntwort(ByVal Res As WSCallResponse) As Byte()
-        Dim Felder = GetType(WSCallResponse).GetFields().Where(Function(f) f.GetCustomAttributes(GetType(MessageBodyMemberAttribute), False).Any()).
-            OrderBy(Function(f) CType(f.GetCustomAttributes(GetType(MessageBodyMemberAttribute), False)(0), MessageBodyMemberAttribute).Order)
-        Dim Werte = Felder.Select(Function(f) f.GetValue(Res)).ToArray()
+        Dim Werte = Rumpffelder(GetType(WSCallResponse)).Select(Function(f) f.GetValue(Res)).ToArray()
         Return SoapHuelle(Sub(w) Nachricht(GetType(WSCallResponse), "wscallResponse").Serialize(w, Werte))
     End Function
 
