@@ -59,7 +59,8 @@ Public Class clsLibraSBaseAdresse
                 ' ToString turns a DBNull column into an empty string, so every loaded parameter
                 ' holds a string until the command converts it to its SqlDbType on execution. A
                 ' column without a registered parameter, such as AdressID, is not loaded.
-                If GetParameterNameFromFieldName(objColumn.ColumnName) IsNot Nothing Then objCmdAkt.Parameters(GetParameterNameFromFieldName(objColumn.ColumnName)).Value = objDR.Item(objColumn.ColumnName).ToString
+                Dim ParName As String = GetParameterNameFromFieldName(objColumn.ColumnName)
+                If ParName IsNot Nothing Then objCmdAkt.Parameters(ParName).Value = objDR.Item(objColumn.ColumnName).ToString
             Next
             objDR = Nothing
             objDS = Nothing
