@@ -15,7 +15,7 @@ Partial Public Module modArtikel
             If rs.Tables(0).Rows.Count > 0 Then
                 For Each dr In rs.Tables(0).Rows
                     ' An empty prefix would match every ISBN, so it is skipped.
-                    If Not StringLeer(Nz(dr("ISBNPräfix"), "")) Then
+                    If Not StringLeer(EZString.Nz(dr("ISBNPräfix"), "")) Then
                         'Trenner entfernen
                         W_VerlagsPräfix = Replace(CStr(dr("ISBNPräfix")), "-", "")
                         ISBN = ISBN.Replace("-", "")

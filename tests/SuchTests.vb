@@ -79,6 +79,24 @@ Public Class SuchTests
     End Sub
 
     <Fact>
+    Public Sub VerlagsgruppeNachISBNPraefix()
+        S.Ausfuehren("INSERT INTO Vorgaben (Feldname, Wert) VALUES ('VerlagsZusammenschlussVerwenden', '1')")
+        S.Ausfuehren("INSERT INTO Artikel_Verlagszuweisung (ISBNPräfix, Bezeichnung) VALUES ('978-3-98012', 'Ofen & Mond Gruppe')")
+        S.Ausfuehren("INSERT INTO Artikel_Verlagszuweisung (ISBNPräfix, Bezeichnung) VALUES (NULL, 'leer')")
+        Try
+            Dim B = Bib()
+            B.SEARCH_ISBN("9783980123419")
+            B.SEARCH_ISBN("9780140422955")
+        Finally
+            S.Ausfuehren("DELETE FROM Vorgaben WHERE Feldname = 'VerlagsZusammenschlussVerwenden'")
+            S.Ausfuehren("DELETE FROM Artikel_Verlagszuweisung")
+        End Try
+        Assert.Equal("Ofen & Mond Gruppe", CStr(S.Wert("SELECT Verlag FROM Artikel WHERE ISBN = '9783980123419'")))
+        ' A prefix row without a prefix is skipped: the title keeps its own publisher.
+        Assert.Equal("Mondlicht Verlag", CStr(S.Wert("SELECT Verlag FROM Artikel WHERE ISBN = '9780140422955'")))
+    End Sub
+
+    <Fact>
     Public Sub StapelNachQuelleUndNachISBN()
         For Each ISBN In {"9783980123419", "9783980123426", "9783161484100", ""}
             S.Ausfuehren("INSERT INTO Artikel_ISBN_Stapel (ISBN) VALUES ('" & ISBN & "')")
