@@ -171,7 +171,7 @@ Public Class ArtikelProcedures
             Next
 
         Catch e As Exception
-
+            If vlbAPI IsNot Nothing Then vlbAPI.CloseDatabase()
         End Try
 
         'in Matchcodeliste wurde die Nummer der Ergebnisliste eingetragen -> Aktualisieren
@@ -244,7 +244,7 @@ Public Class ArtikelProcedures
             Next
 
         Catch e As Exception
-
+            If vlbAPI IsNot Nothing Then vlbAPI.CloseDatabase()
         End Try
 
         'in Matchcodeliste wurde die Nummer der Ergebnisliste eingetragen -> Aktualisieren

@@ -115,6 +115,8 @@ Public Class EZString
 
         'Der Suffix verarbeiten (letzte Ziffern und auffuellen)
         S1 = Trim(Nr)
+        ' The carry ends at the empty prefix, so "99" with MaxLength 2 wraps round to "00".
+        If S1 = "" Then Return ""
         SDestEnd = ""
         'Zahlen keinen Ueberlauf auslosen lassen
 
@@ -154,11 +156,12 @@ Public Class EZString
             'Ist der Suffix ein Char oder ein nummerischer wert?
 
             'Wenn Buchstabe, dann inkrementieren
+            ' Only digits belong to the suffix, so the dash in "Bla-1" stays in front of it.
             i = 0
             Do
                 i = i + 1
                 Test = Right(S1, i)
-            Loop While (IsNumeric(Test) = True) And (i <= Len(S1))
+            Loop While (IsNumeric(Test) = True) And IsNumeric(Left(Test, 1)) And (i <= Len(S1))
 
             If i > 1 Then
                 'Das ist eine Zahl als Ganzes, der String muss mit der Suffixstelle verknuepft werden - nummer kann auf Null beginnen und Laufzeitfehler verursachen
@@ -195,10 +198,10 @@ Public Class EZString
             Dim intI As Short
 
             For intI = 1 To strA.AnzahlTeilStrings
-                AppendString(strA.GetTeilString(intI), False)
+                AppendString(strA.GetTeilString(intI), OnlyAppendIfCurIsNotEmpty)
             Next
         Else
-            AppendString(strA.ToString, False)
+            AppendString(strA.ToString, OnlyAppendIfCurIsNotEmpty)
         End If
     End Sub
 
@@ -226,6 +229,8 @@ Public Class EZString
                 rtbToAdd.SelectionLength = rtbToAdd.TextLength
                 rtbCurrent.SelectedRtf = rtbToAdd.SelectedRtf
                 strWert = rtbCurrent.Rtf
+                rtbCurrent.Dispose()
+                rtbToAdd.Dispose()
                 rtbCurrent = Nothing
                 rtbToAdd = Nothing
 
@@ -268,7 +273,8 @@ Public Class EZString
             Dim rtbT As New RichTextBox
 
             rtbT.Text = strWert
-            Return rtbT.Rtf
+            GetRTFText = rtbT.Rtf
+            rtbT.Dispose()
             'Beim übersetzen geht auch die bisher definierte Ebene verloren!
         End If
 
@@ -281,6 +287,7 @@ Public Class EZString
             Dim rtbT As New RichTextBox
             rtbT.Rtf = strWert
             GetASCIIText = rtbT.Text
+            rtbT.Dispose()
 
             rtbT = Nothing
         Else
@@ -366,7 +373,8 @@ Public Class EZString
     Public Function ReplaceStrings(ByVal strFind As String, ByVal strReplace As String, Optional ByVal StartPos As Integer = 1) As String
         'Replaces strings in lokal string
 
-        Value = Replace(Value, strFind, strReplace, StartPos)
+        ' Replace returns the text from StartPos on, so the part before it is put back in front.
+        Value = Left(Value, StartPos - 1) & Replace(Value, strFind, strReplace, StartPos)
 
         Return Value
     End Function
@@ -386,10 +394,10 @@ Public Class EZString
         Dim intI As Integer
 
         For intI = 1 To objColTeilstrings.Count
-            If Left(objColTeilstrings(intI), 5) = "<?XML" Then Return True
+            If UCase(Left(objColTeilstrings(intI), 5)) = "<?XML" Then Return True
         Next
 
-        Return Left(strWert, 5) = "<?XML"
+        Return UCase(Left(strWert, 5)) = "<?XML"
     End Function
     ''' <summary>
     ''' This writes strWert directly, so the parts collection keeps its previous contents.

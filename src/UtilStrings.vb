@@ -143,9 +143,11 @@ L0:
 
         Dim aStream As New System.IO.FileStream(FileName, System.IO.FileMode.Create)
 
-        aSerializer.Serialize(aStream, Obj)
-
-        aStream.Close()
+        Try
+            aSerializer.Serialize(aStream, Obj)
+        Finally
+            aStream.Close()
+        End Try
 
     End Sub
 

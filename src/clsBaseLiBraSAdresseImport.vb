@@ -330,7 +330,7 @@ Public MustInherit Class clsBaseLiBraSAdresseImport
     End Property
     Public Overridable ReadOnly Property Verlagsauslieferung() As String
         Get
-            Return False
+            Return ""
         End Get
     End Property
     Public Overridable ReadOnly Property Jahresguthaben() As Double

@@ -175,7 +175,7 @@ Public Class clsBaseLiBraSArtikel
                 strWKZ = "EUR"
 
             Case Else
-                strWKZ = UCase(WKZ)
+                strWKZ = UCase(Trim(WKZ))
         End Select
 
         Dim ds As DataSet

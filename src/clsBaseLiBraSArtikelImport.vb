@@ -136,14 +136,14 @@ Public MustInherit Class clsBaseLiBraSArtikelImport
     End Function
     
     ''' <summary>
-    ''' Rewrites the stored VK of one article whenever a hit's price differs from it. Unlike
-    ''' AddNewArtikel, this does not add VKAufschlag.
+    ''' Rewrites the stored VK of one article whenever a hit's price differs from it, and returns
+    ''' True when the ISBN was found. Unlike AddNewArtikel, this does not add VKAufschlag.
     ''' </summary>
     Public Overridable Function CheckArtikelVK_ISBN(ByVal Artikelident As Integer, ByVal ISBN As String) As Boolean
         Dim objAdoCom As New SqlClient.SqlCommand
         If OpenDatabase() Then
             If StartISBNSearch(ISBN) Then
-
+                CheckArtikelVK_ISBN = True
                 Do
                     objCurArtikel = New clsBaseLiBraSArtikel
                     Call GefundeneDatenÜbernehmen()

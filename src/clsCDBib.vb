@@ -47,10 +47,12 @@ Public Class clsCDBib
 
     ''' <summary>
     ''' The ISBN without hyphens forms both the query value and the file name. For example,
-    ''' "978-3-16-148410-0" is saved as 9783161484100.jpg in the cover path.
+    ''' "978-3-16-148410-0" is saved as 9783161484100.jpg in the cover path. Returns whether that
+    ''' file is there afterwards.
     ''' </summary>
     Public Function DownloadPicture_VLB(ByVal ISBN) As Boolean
         DownloadPicture(New Uri(My.Settings.LiBraSBiblio_VLB_CoverUrl & "?ISBN=" & Replace(ISBN, "-", "") & "&Size=M"), getCoverPath() & Replace(ISBN, "-", "") & ".jpg")
+        Return System.IO.File.Exists(getCoverPath() & Replace(ISBN, "-", "") & ".jpg")
     End Function
     ''' <summary>
     ''' Trusted uses Windows authentication and ignores User and Pwd.
@@ -288,12 +290,14 @@ Public Class clsCDBib
                 objVLB.CDPfad = CStr(objlief.Item("PfadZuCD").ToString)
 
                 objVLB.OpenDatabase()
-                ' In name-only mode the method returns with the answer of the first supplier row.
-                ' CloseDatabase, the Artikelident update and the connection close below are not
-                ' reached on this path.
+                ' In name-only mode the method returns with the answer of the first supplier row,
+                ' after closing that row's database and a connection it opened itself. The
+                ' Artikelident update below is not reached on this path.
                 If nurVerlagsnameAbrufen = True Then
                     Dim retVerlag As String = ""
                     retVerlag = objVLB.getVerlagsname(ISBN, retVerlag)
+                    objVLB.CloseDatabase()
+                    If NeuCon = True Then objCon.Close()
                     If retVerlag <> "" Then
                         Verlagsname = retVerlag
                         Return True
@@ -374,6 +378,8 @@ Public Class clsCDBib
                 If nurVerlagsnameAbrufen = True Then
                     Dim retVerlag As String = ""
                     retVerlag = objKNV.getVerlagsname(ISBN, retVerlag)
+                    objKNV.CloseDatabase()
+                    If NeuCon = True Then objCon.Close()
                     If retVerlag <> "" Then
                         Verlagsname = retVerlag
                         Return True
@@ -447,6 +453,8 @@ Public Class clsCDBib
                 If nurVerlagsnameAbrufen = True Then
                     Dim retVerlag As String = ""
                     objUmbreit.getVerlagsname(ISBN, retVerlag)
+                    objUmbreit.CloseDatabase()
+                    If NeuCon = True Then objCon.Close()
                     If retVerlag <> "" Then
                         Verlagsname = retVerlag
                         Return True
@@ -523,6 +531,8 @@ Public Class clsCDBib
                     If nurVerlagsnameAbrufen = True Then
                         Dim retVerlag As String = ""
                         retVerlag = objLibri.getVerlagsname(ISBN, retVerlag)
+                        objLibri.CloseDatabase()
+                        If NeuCon = True Then objCon.Close()
                         If retVerlag <> "" Then
                             Verlagsname = retVerlag
                             Return True
@@ -596,6 +606,8 @@ Public Class clsCDBib
                 If nurVerlagsnameAbrufen = True Then
                     Dim retVerlag As String = ""
                     retVerlag = objKOE.getVerlagsname(ISBN, retVerlag)
+                    objKOE.CloseDatabase()
+                    If NeuCon = True Then objCon.Close()
                     If retVerlag <> "" Then
                         Verlagsname = retVerlag
                         Return True
@@ -951,10 +963,10 @@ Public Class clsCDBib
 
     ''' <summary>
     ''' Runs SEARCH_ISBN in name-only mode, which also clears this ProgID's result rows and counts a
-    ''' hit for the catalogue that finds a name. Verlagsname is not reset first, so an ISBN shorter
-    ''' than 9 characters returns the name from the previous call.
+    ''' hit for the catalogue that finds a name. An ISBN shorter than 9 characters gives "".
     ''' </summary>
     Public Function getVerlagsname(ByVal ISBN As String) As String
+        Verlagsname = ""
         SEARCH_ISBN(ISBN, False, False, False, True)
         getVerlagsname = Verlagsname
 
@@ -1003,6 +1015,7 @@ Public Class clsCDBib
             Dim image As System.Drawing.Image = System.Drawing.Image.FromStream(ms, True)
             ' Save overwrites an existing file of the same name.
             image.Save(ImgPath, System.Drawing.Imaging.ImageFormat.Jpeg)
+            image.Dispose()
 
         Catch ex As Exception
             Return ""

@@ -169,7 +169,7 @@ Public Class clsEAN
                     erg = True
                 Else
                     erg = False
-                    If sollPrüfziffer Then
+                    If sollPrüfziffer IsNot Nothing Then
                         sollPrüfziffer = Check
                     End If
                 End If
@@ -252,14 +252,18 @@ Public Class clsEAN
                     SQL_Strg.Value = Mid(SQL_Strg.Value, Len(SQL_Strg.Value) - 9, 10)
                 End If
                 If Len(NR) >= 10 Then
-                    SQL_Strg.Value = NR
+                    SQL_Strg.Value = Replace(NR, "-", "")
                     'Gemäß der ISBN-Konvention wird ermittelt,
                     'bis zu welcher Suchtiefe von Gruppe, Verlags-
                     'nummer und Bandnummer vorhanden ist.
                     Dim Works_done As Boolean = False, onlyFirsTime As Boolean
+                    ' The ten digits of the ISBN follow the 978/979 prefix of an ISBN-13 at offset 3.
+                    Dim o As Integer = Len(SQL_Strg.Value) - 10
+                    ' The longest publisher number that VerlagsNummerEintragen keeps has 8 digits.
+                    pos = 8
                     objCommand.Connection = objActiveConnection
                     objCommand.CommandType = CommandType.Text
-                    If Len(NR) = 10 Then
+                    If Len(SQL_Strg.Value) = 10 Then
                         onlyFirsTime = False
                     Else
                         onlyFirsTime = True
@@ -270,7 +274,7 @@ Public Class clsEAN
                         If onlyFirsTime Then
                             strVerlagsNr = Mid(SQL_Strg.Value, 4, pos)
                         Else
-                            strVerlagsNr = Mid(SQL_Strg.Value, 1, pos)
+                            strVerlagsNr = Mid(SQL_Strg.Value, o + 1, pos)
                         End If
                         objCommand.CommandText = "SELECT * FROM VerlagsNummern WHERE VerlagsNr = @VerlagsNr"
                         objCommand.Parameters.Clear()
@@ -280,6 +284,8 @@ Public Class clsEAN
                         Try
                             DA.Fill(DS)
                         Catch Ex
+                            ' A failed query ends the search, and the number is returned as given.
+                            Works_done = True
                         End Try
                         If DS.Tables.Count > 0 Then
                             If DS.Tables(0).Rows.Count = 0 Then
@@ -287,9 +293,9 @@ Public Class clsEAN
                                 pos -= 1
                                 If pos < 3 Then
                                     If GlobalVar.ISBN_mitStrichen Then
-                                        ' Fixed fallback split 3-1-3-5-1, used when no
-                                        ' publisher-number row matched.
-                                        Return Mid(SQL_Strg.Value, 1, 3) & "-" & Mid(SQL_Strg.Value, 4, 1) & "-" & Mid(SQL_Strg.Value, 5, 3) & "-" & Mid(SQL_Strg.Value, 8, 5) & "-" & Mid(SQL_Strg.Value, 13, 1)
+                                        ' Fixed fallback split 3-1-3-5-1, or 1-3-5-1 for an
+                                        ' ISBN-10, used when no publisher-number row matched.
+                                        Return Left(SQL_Strg.Value, o) & If(o > 0, "-", "") & Mid(SQL_Strg.Value, o + 1, 1) & "-" & Mid(SQL_Strg.Value, o + 2, 3) & "-" & Mid(SQL_Strg.Value, o + 5, 5) & "-" & Mid(SQL_Strg.Value, o + 10, 1)
                                     Else
                                         Return SQL_Strg.ReplaceStrings("-", "", 1)
                                     End If
@@ -301,14 +307,15 @@ Public Class clsEAN
                                     ' Splits by the table row. With LandKZLänge 1 and VerlagsNr
                                     ' "3463" (length 4), "9783463402116" becomes
                                     ' "978-3-463-40211-6": group 1 digit, publisher 4-1=3 digits,
-                                    ' title 9-4=5 digits, then the check digit.
-                                    NR = Left(SQL_Strg.Value, 3) & "-" & Mid(SQL_Strg.Value, 4, DR("LandKZLänge")) & "-" & Mid(SQL_Strg.Value, DR("LandKZLänge") + 4, (Len(DR("VerlagsNr")) - DR("LandKZLänge"))) & "-" & Mid(SQL_Strg.Value, Len(DR("VerlagsNr")) + 4, 9 - Len(DR("VerlagsNr"))) & "-" & Mid(SQL_Strg.Value, Len(SQL_Strg.Value), 1)
+                                    ' title 9-4=5 digits, then the check digit. An ISBN-10 has
+                                    ' no "978-" in front.
+                                    NR = Left(SQL_Strg.Value, o) & If(o > 0, "-", "") & Mid(SQL_Strg.Value, o + 1, DR("LandKZLänge")) & "-" & Mid(SQL_Strg.Value, DR("LandKZLänge") + o + 1, (Len(DR("VerlagsNr")) - DR("LandKZLänge"))) & "-" & Mid(SQL_Strg.Value, Len(DR("VerlagsNr")) + o + 1, 9 - Len(DR("VerlagsNr"))) & "-" & Mid(SQL_Strg.Value, Len(SQL_Strg.Value), 1)
                                 Else
                                     NR = SQL_Strg.ReplaceStrings("-", "", 1)
                                 End If
                                 Make_ISBN_Format = NR
+                                Works_done = True
                             End If
-                            Works_done = True
                         End If
                         If Not Works_done Then
                             onlyFirsTime = False
@@ -341,7 +348,8 @@ Public Class clsEAN
 
     ''' <summary>
     ''' A valid EAN-13 is returned exactly as stored, hyphens included. Otherwise "978" is put in
-    ''' front and character 13 is replaced by the computed EAN check digit.
+    ''' front of the number without hyphens and character 13 is replaced by the computed EAN check
+    ''' digit.
     ''' </summary>
     Public Function GetEAN() As String
         Dim PZ As String = ""
@@ -351,7 +359,7 @@ Public Class clsEAN
         If EAN_Ok(Me.Value, CharPrüfZiff) Then
             Return Me.Value
         Else
-            NewNr = "978" & Me.Value
+            NewNr = "978" & Replace(Me.Value, "-", "")
             If Not EAN_Ok(NewNr, PZ) Then NewNr = Left(NewNr, 12) & PZ
             Return NewNr
         End If

@@ -230,7 +230,7 @@ Public Class clsKNVAPI
                 End If
             End If
 
-            .Menge = 99
+            .Menge = Menge
             .MengeSpecified = True
         End With
         Try
@@ -252,6 +252,8 @@ Public Class clsKNVAPI
         Dim Datenbanken(0) As String
         If OpenDatabase() = True Then
             Try
+                ' No article from an earlier lookup is returned for this one.
+                objCurArtikel = Nothing
                 ReDim SuchTermFeld(0)
                 SuchTermFeld(0) = New KNVWebserviceV2.QueryPartType
                 SuchTermFeld(0).SimpleTerm = New KNVWebserviceV2.SimpleTermType()
@@ -316,6 +318,7 @@ Public Class clsKNVAPI
                 End If
 
             Catch excCurr As Exception
+                writeLog("KNV Suche", "Exception", "getArtikelViaISBN", "KNV: " & excCurr.Message)
                 intCounterDatenuebernahme = 0
                 ' Inside Catch this name refers to the field, because the local declared in the
                 ' Try block is out of scope here. A failed lookup therefore clears the stored

@@ -484,9 +484,9 @@ Public Class clsLIBRIKOEAPI
     End Sub
 
     Public Overrides Function OpenDatabase() As Boolean
-        ' Reference-counted session: only the first open logs in; later opens return True without
-        ' contacting the service. If the login fails, the count stays 0, so the next open tries
-        ' again.
+        ' Only the first open logs in; later opens return True without contacting the service, so
+        ' the searches' nested opens share the session. If the login fails, the count stays 0, so
+        ' the next open tries again.
         If intOpenCount = 0 Then
             Try
                 OpenDatabase = KOE_WebService_login(WebLogin, WebPwd, ApiVersion, BenutzerInfo)
@@ -503,12 +503,12 @@ Public Class clsLIBRIKOEAPI
     End Function
 
     Public Overrides Sub CloseDatabase()
-        ' Logout happens only when the last open reference is released. Every call must pair with
-        ' an OpenDatabase that returned True, because the count is decremented unconditionally.
+        ' The logout is sent when the open session is closed. A further close leaves the count at
+        ' 0, so the next open logs in again.
         If intOpenCount = 1 Then
             Libri_WebService_Logout(ApiVersion)
+            intOpenCount = intOpenCount - 1
         End If
-        intOpenCount = intOpenCount - 1
     End Sub
     Public Overrides Function StartISBNSearch(ByVal ISBN As String) As Boolean
         lastISBN = ""
@@ -559,7 +559,8 @@ Public Class clsLIBRIKOEAPI
                 ms.Write(bytes, 0, bytes.Length)
 
                 Dim img As Image = Image.FromStream(ms, True)
-                img.Save(imgName, System.Drawing.Imaging.ImageFormat.Gif)
+                img.Save(imgName, System.Drawing.Imaging.ImageFormat.Jpeg)
+                img.Dispose()
 
             Catch ex As Exception
                 Return ""

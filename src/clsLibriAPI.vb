@@ -341,8 +341,8 @@ Public Class clsLibriApi
     End Function
 
     Public Function getArtikelViaResult(ByVal ISBN As String) As clsBaseLiBraSArtikel
-        ' This always returns a fresh article. Its fields stay empty when the search found
-        ' nothing, returned Nothing or threw, because those exceptions are swallowed.
+        ' This returns a fresh article, whose fields stay empty when the search found nothing,
+        ' or Nothing when the search or taking over its data threw.
         objCurArtikel = New clsBaseLiBraSArtikel
 
         ' This overwrites GefundeneTitel, possibly with Nothing.
@@ -351,7 +351,7 @@ Public Class clsLibriApi
         Try
             If GefundeneTitel.Data(0).Count > 0 Then GefundeneDatenÜbernehmen(False)
         Catch ex As Exception
-
+            objCurArtikel = Nothing
         End Try
 
         Return objCurArtikel
@@ -636,8 +636,8 @@ Public Class clsLibriApi
     End Sub
 
     ''' <summary>
-    ''' This is a reference count. Only the first open logs in, and the count rises only if the
-    ''' login succeeded. Later calls return True without checking the session.
+    ''' Only the first open logs in, and the count rises only if the login succeeded. Later calls
+    ''' return True without checking the session, so the searches' nested opens share it.
     ''' </summary>
     Public Overrides Function OpenDatabase() As Boolean
         Dim lngLoginResult As Boolean
@@ -659,12 +659,12 @@ Public Class clsLibriApi
     End Function
 
     Public Overrides Sub CloseDatabase()
-        ' The logout is sent only when the last open is closed. The count is decremented on every
-        ' call.
+        ' The logout is sent when the open session is closed. A further close leaves the count at
+        ' 0, so the next open logs in again.
         If intOpenCount = 1 Then
             Libri_WebService_Logout(Me.ApiVersion)
+            intOpenCount = intOpenCount - 1
         End If
-        intOpenCount = intOpenCount - 1
     End Sub
 
     Public Overrides Function StartISBNSearch(ByVal ISBN As String) As Boolean
@@ -721,7 +721,8 @@ Public Class clsLibriApi
 
                 ms.Write(imageBytes, 0, imageBytes.Length)
                 Dim image As System.Drawing.Image = System.Drawing.Image.FromStream(ms, True)
-                image.Save(strFilename, System.Drawing.Imaging.ImageFormat.Gif)
+                image.Save(strFilename, System.Drawing.Imaging.ImageFormat.Jpeg)
+                image.Dispose()
             Catch ex As Exception
                 Return ""
             End Try

@@ -132,7 +132,7 @@ Public Class clsUmbreitAPI
                 objReader.Close()
                 readStream.Close()
             Catch ex As Exception
-                Return True
+                Return False
             End Try
 
             gefundeneTitel = strDaten.Split(CChar(Chr(13)))
@@ -169,7 +169,7 @@ Public Class clsUmbreitAPI
             Exit Sub
         End If
 
-        If strLine(9) <> "" Then
+        If strLine(8) <> "" Then
             objCurArtikel.Autor = strLine(8)
         End If
         objCurArtikel.EAN.Value = strLine(67)

@@ -187,7 +187,9 @@ Public Class clsVLBAPI
 
         Catch exweb As WebException
             ' A WebException still carries the HTTP status of the failed response, and that status
-            ' is returned instead of an exception.
+            ' is returned instead of an exception. Without a response, as on a timeout, there is
+            ' no status.
+            If exweb.Response Is Nothing Then Return HttpStatusCode.Unused
             Return CType(exweb.Response, Net.HttpWebResponse).StatusCode
         Catch ex As Exception
             Return HttpStatusCode.Unused
@@ -214,6 +216,8 @@ Public Class clsVLBAPI
     Dim intANzahlgefunden As Integer
 
     Public Overrides Function StartISBNSearch(ByVal ISBN As String) As Boolean
+        ' No result of an earlier search is left for this one.
+        GefundeneTitelObject = Nothing
         If OpenDatabase() Then
             Dim wISBN As String = ""
 
@@ -258,8 +262,7 @@ Public Class clsVLBAPI
 
         End If
 
-        ' True only when the JSON parsed and exactly one title was found. When the login fails,
-        ' the object from the previous search is left in place.
+        ' True only when the JSON parsed and exactly one title was found.
         If Not GefundeneTitelObject Is Nothing And intANzahlgefunden = 1 Then Return True Else Return False
     End Function
 
@@ -722,7 +725,7 @@ Public Class clsVLBAPI
         ' a query string, e.g. "/api/v1/products?page=1&size=2&...".
         Select Case wfunction
             Case VlbFunction.Verlag
-                url = url & getFunction(wfunction) & "/publisher/" & wRequest
+                url = url & getFunction(wfunction) & "publisher/" & wRequest
             Case VlbFunction.Register
                 url = url & getFunction(wfunction) & "index/" & wRequest
             Case VlbFunction.ProductDetail, VlbFunction.Media

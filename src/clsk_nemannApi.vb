@@ -54,15 +54,15 @@ Public Class clskönemannApi
 
             Case "Mwst"
                 GefundenerWert = Nz(ParseOnix(GefundeneTitel, "<st>", "</st>"), 2)
-                ' Maps the rate in the feed to the article's VAT code: the full rate gives 1 and
-                ' the half rate gives 2. A rate matching neither shows a message and keeps the raw
-                ' value.
-                If GlobalVar.GetMwstFaktor("voll", False) - Convert.ToDouble(GefundenerWert) = 0 Then
+                ' Maps the rate in the feed to the article's VAT code: a missing rate and the full
+                ' rate give 1 and the half rate gives 2. A rate matching neither shows a message
+                ' and keeps the raw value.
+                If GefundenerWert = "" Then
+                    GefundenerWert = 1
+                ElseIf GlobalVar.GetMwstFaktor("voll", False) - Convert.ToDouble(GefundenerWert) = 0 Then
                     GefundenerWert = 1
                 ElseIf GlobalVar.GetMwstFaktor("halb", False) - Convert.ToDouble(GefundenerWert) = 0 Then
                     GefundenerWert = 2
-                ElseIf GefundenerWert = "" Then
-                    GefundenerWert = 1
                 Else
                     MsgBox("Fehler in der KönemannApi. Bitte  DORDEREL - LiBraS die ISBN mitteilen")
                 End If
@@ -219,8 +219,12 @@ Public Class clskönemannApi
         objCurArtikel.Warengruppe = GetDatenFelder("WarenGrp") & StrDup(3 - Len(GetDatenFelder("WarenGrp")), "0")
         objCurArtikel.WarGrIndex = GetDatenFelder("WarenGrpIndex")
         objCurArtikel.Verlag = GetDatenFelder("Verlag")
-        ' CBool needs "True", "False" or a number here; an empty tag throws.
-        objCurArtikel.Preisbindung = CBool(GetDatenFelder("PreisBindung"))
+        ' CBool needs "True", "False" or a number here; any other tag, an empty one too, keeps the
+        ' article's default.
+        Try
+            objCurArtikel.Preisbindung = CBool(GetDatenFelder("PreisBindung"))
+        Catch ex As Exception
+        End Try
         If MitBild Then
             ' The cover tag holds a path relative to the service base address.
             Dim url As New System.Uri("http://www.pritevan.de/bibsvc/" & GetDatenFelder("Cover"))
@@ -232,8 +236,9 @@ Public Class clskönemannApi
         If intOpenCount = 0 Then
             Try
                 SessionID = Könemann_WebService_login(WebLogin, WebPwd)
-                OpenDatabase = True
-                intOpenCount += 1
+                ' The login gives an empty session when it fails.
+                OpenDatabase = SessionID <> ""
+                If OpenDatabase Then intOpenCount += 1
             Catch ex As Exception
                 MsgBox(ex.ToString())
                 OpenDatabase = False
@@ -243,9 +248,11 @@ Public Class clskönemannApi
         End If
     End Function
     Public Overrides Sub CloseDatabase()
-        ' Logs out only when the last open is being closed.
-        If intOpenCount = 1 Then Call Könemann_WebService_Logout()
-        intOpenCount -= 1
+        ' Logs out when the open session is closed; a further close leaves the count at 0.
+        If intOpenCount = 1 Then
+            Call Könemann_WebService_Logout()
+            intOpenCount -= 1
+        End If
     End Sub
     Public Overrides Function StartISBNSearch(ByVal ISBN As String) As Boolean
         StartISBNSearch = False

@@ -66,13 +66,13 @@ Partial Public Module modArtikel
             autorenNeuEintragen = False
             If Not (Artikel.EAN.StringLeer) Then
 
-                GefundenOK = ArtikelSucheSQL(ProgID, Artikel.EAN.Value, gefundenAusRst, True, 0, False, False, False, False, BlockArtikel, BlockVK, BlockWG, BlockMatchcode, False)
+                GefundenOK = ArtikelSucheSQL(ProgID, Artikel.EAN.Value, gefundenAusRst, True, 0, False, False, False, BlockArtikel, BlockVK, BlockWG, BlockMatchcode, False, False)
 
                 If Not GefundenOK And Artikel.AnzahlWeitereISBN > 0 Then
                     ' Further ISBNs are tried in order, and the first hit wins.
                     For anz As Int16 = 1 To Artikel.AnzahlWeitereISBN
 
-                        GefundenOK = ArtikelSucheSQL(ProgID, Artikel.WeitereISBN(anz), gefundenAusRst, True, 0, False, False, False, False, BlockArtikel, BlockVK, BlockWG, BlockMatchcode, False)
+                        GefundenOK = ArtikelSucheSQL(ProgID, Artikel.WeitereISBN(anz), gefundenAusRst, True, 0, False, False, False, BlockArtikel, BlockVK, BlockWG, BlockMatchcode, False, False)
                         If GefundenOK Then Exit For
                     Next
                 End If
@@ -182,7 +182,7 @@ Partial Public Module modArtikel
                         RstA = RstV.Tables(0).Rows(0)
                         ' The comparison uses the same truncation lengths as the UPDATE below, so
                         ' a record written by this method can match itself again.
-                        If RstA.Item("Bezeichnung").ToString = Artikel.Titel And RstA.Item("Autor").ToString = Mid(Artikel.Autor, 1, cLenAutor) And RstA.Item("Verlag").ToString = Mid(Artikel.Verlag, 1, 50) And RstA.Item("BandNr") = Artikel.BandNr And RstA.Item("MWST") = Artikel.MWST And RstA.Item("ErschJahr").ToString = Mid(Artikel.Erscheinung, 1, cLenErschJahr) And RstA.Item("Auflage").ToString = Mid(Artikel.Auflage, 1, 50) And RstA.Item("Einband").ToString = Mid(Artikel.Einband, 1, 5) Then
+                        If RstA.Item("Bezeichnung").ToString = Artikel.Titel And RstA.Item("Autor").ToString = Mid(Artikel.Autor, 1, cLenAutor) And RstA.Item("Verlag").ToString = Mid(Artikel.Verlag, 1, 50) And RstA.Item("BandNr").ToString = Artikel.BandNr And RstA.Item("MWST") = Artikel.MWST And RstA.Item("ErschJahr").ToString = Mid(Artikel.Erscheinung, 1, cLenErschJahr) And RstA.Item("Auflage").ToString = Mid(Artikel.Auflage, 1, 50) And RstA.Item("Einband").ToString = Mid(Artikel.Einband, 1, 5) Then
                             gefundenAusRst = CInt(RstA.Item("ArtikelIdent"))
                         End If
                     End If
@@ -343,7 +343,7 @@ Partial Public Module modArtikel
                 Setter = Setter & "VerpackEinh=" & Replace(Str(Artikel.VerpackMenge), ",", ".") & ","
 
                 If Not (UtilStrings.StringLeer(Artikel.VerpackEinheit)) Then
-                    Setter = Setter & "EinheitText=" & SqlWert(objCommand, Left(Str(Artikel.VerpackEinheit), 10)) & ","
+                    Setter = Setter & "EinheitText=" & SqlWert(objCommand, Left(Artikel.VerpackEinheit, 10)) & ","
                 End If
 
 

@@ -453,9 +453,9 @@ Partial Public Module modArtikel
             If Artikel.EKNetto > 0 Then
                 strSQL = strSQL & "EK=" & Replace(Str(SetNachkomma(Artikel.EKNetto, 2)), ",", ".") & ","
             End If
-            ' Hauptlieferant is only written when the article already has a main supplier row, so
-            ' the first supplier entered here never gets the flag.
-            If Not blnFirstTime And blnHauptLieferant Then
+            ' Hauptlieferant is written for a supplier entered or kept as main supplier, also when
+            ' the article has no main supplier yet.
+            If blnHauptLieferant Then
                 strSQL = strSQL & "Hauptlieferant=1,"
             End If
             objCom_Lieferant.CommandText = Left(strSQL, Len(strSQL) - 1) & " WHERE Artikelident=" & ArtikelIdent & " AND LieferantNr=" & LieferantNr

@@ -13,10 +13,10 @@ Partial Public Module modArtikel
             If aKey = 4 Then
                 Dim [aS] As String
                 ' Recursively formats up to 13 characters after the three-character prefix.
-                [aS] = FormatISBN(Mid(S, 4, Warengruppe))
+                [aS] = FormatISBN(Mid(S, 4, 13))
                 ' An unchanged remainder means no grouping happened, so the hyphen-free input is
                 ' returned with no prefix hyphen.
-                If [aS] <> Mid(S, 4, Warengruppe) Then
+                If [aS] <> Mid(S, 4, 13) Then
                     Return Left(S, 3) & "-" & [aS] ' Teil mit dem -
                 Else
                     Return S

@@ -74,7 +74,8 @@ Partial Public Module modArtikel
 
     ''' <summary>
     ''' The SELECT must name one table and return its primary key, or the command builder cannot
-    ''' produce the UPDATE. Errors are caught here and not passed on.
+    ''' produce the UPDATE. Errors are caught here and not passed on; the result is True only when
+    ''' the update ran.
     ''' </summary>
     Public Function UpdateRecordset(
             ByVal strSELECT As String,
@@ -94,6 +95,7 @@ Partial Public Module modArtikel
             daContext.SelectCommand = Befehl
             daContext.UpdateCommand = BefehlsBuilder.GetUpdateCommand
             daContext.Update(DS)
+            UpdateRecordset = True
         Catch ex As Exception
         End Try
 
@@ -418,19 +420,17 @@ Partial Public Module modArtikel
 
                 Case Matchcode_Suche
                     ' Before a matchcode search the key is tried as an own article number through
-                    ' a recursive call. A hit ends the search, with ResultIdent already set by
-                    ' that call.
-                    If EigeneArtikelNrIgnorieren = False And InStr(SuchKey, "'") = 0 Then
-                        If ArtikelSucheSQL(ProgID, SuchKey, ResultIdent, ISBNEindeutig, Eigene_Artikel_Nummer, DeaktiveAusschließen:=DeaktiveAusschließen) = False Then
-                            Tabelle = "Matchcode"
-                            If S_OK Then
-                                BefehlsText = "SELECT * FROM Artikel WHERE " & RF_AndCondition & " Matchcode Like '0" & Replace(SuchKey, "'", "''") & "*' OR ISBN='" & Replace(SuchKey, "'", "''") & "' OR ISBN='0" & Replace(SuchKey, "'", "''") & "'"
-                            Else
-                                BefehlsText = "SELECT * FROM Artikel WHERE " & RF_AndCondition & " Matchcode Like '" & Replace(SuchKey, "'", "''") & "*'"
-                            End If
+                    ' a recursive call, unless own numbers are ignored or the key holds a quote. A
+                    ' hit ends the search, with ResultIdent already set by that call.
+                    If EigeneArtikelNrIgnorieren OrElse InStr(SuchKey, "'") > 0 OrElse ArtikelSucheSQL(ProgID, SuchKey, ResultIdent, ISBNEindeutig, Eigene_Artikel_Nummer, DeaktiveAusschließen:=DeaktiveAusschließen) = False Then
+                        Tabelle = "Matchcode"
+                        If S_OK Then
+                            BefehlsText = "SELECT * FROM Artikel WHERE " & RF_AndCondition & " Matchcode Like '0" & Replace(SuchKey, "'", "''") & "%' OR ISBN='" & Replace(SuchKey, "'", "''") & "' OR ISBN='0" & Replace(SuchKey, "'", "''") & "'"
                         Else
-                            Return True
+                            BefehlsText = "SELECT * FROM Artikel WHERE " & RF_AndCondition & " Matchcode Like '" & Replace(SuchKey, "'", "''") & "%'"
                         End If
+                    Else
+                        Return True
                     End If
                 Case Warengruppe : Tabelle = "Warengruppe"
                     BefehlsText = "SELECT * FROM Artikel WHERE " & RF_AndCondition & " Warengruppe='" & Replace(SuchKey, "'", "''") & "'"
@@ -465,6 +465,7 @@ Partial Public Module modArtikel
                         BefehlsText = "SELECT * FROM SArtikel_Suche WHERE " & AndCondition & " EigeneArtikelNummer='" & Replace(SuchKey, "'", "''") & "'"
                         DSContext = OpenRecordset(BefehlsText, objActiveConnection)
                         If DSContext.Tables(0).Rows.Count > 0 Then
+                            drA = DSContext.Tables(0).Rows(0)
                             Tabelle = "EigeneArtikelNummer"
                             ArtikelNotFound = False
                         End If
@@ -504,13 +505,13 @@ Partial Public Module modArtikel
             If Vb.Len(Tabelle) > 0 And Vb.Len(SuchKey) > 0 Then
                 If IsNumeric(SuchKey) And Tabelle = "Matchcode" Then
                     ' SQL angleichen, auch wenn ISBN eingetragen wurde
-                    SQLBefehl = "SELECT * FROM Artikel WHERE " & RF_AndCondition & " (" & Tabelle & " like '" & Replace(SuchKey, "'", "''") & "*' OR ISBN='" & SuchKey & "' OR ISBN='0" & SuchKey & "')"
+                    SQLBefehl = "SELECT * FROM Artikel WHERE " & RF_AndCondition & " (" & Tabelle & " like '" & Replace(SuchKey, "'", "''") & "%' OR ISBN='" & SuchKey & "' OR ISBN='0" & SuchKey & "')"
                 ElseIf Tabelle = "ISBN" Then
                     SQLBefehl = "SELECT * FROM SArtikel_Suche WHERE " & AndCondition & " (EAN = '" & Replace(SuchKey, "'", "''") & "' OR EAN='" & Replace(ISBN, "'", "''") & "')"
 
                 Else
 
-                    SQLBefehl = "SELECT * FROM Artikel WHERE " & RF_AndCondition & " (" & Tabelle & " like '" & Replace(SuchKey, "'", "''") & "*')"
+                    SQLBefehl = "SELECT * FROM Artikel WHERE " & RF_AndCondition & " (" & Tabelle & " like '" & Replace(SuchKey, "'", "''") & "%')"
                 End If
                 DSContext = OpenRecordset(SQLBefehl, objActiveConnection)
                 ResultIdent = 0
@@ -520,8 +521,8 @@ Partial Public Module modArtikel
 
                         drA = DSContext.Tables(0).Rows(0)
                         ResultIdent = drA("ArtikelIdent")
-                        ArtikelIstBlockiert = drA("VK_blockieren")
-                        VKIstBlockiert = drA("Artikel_blockieren")
+                        ArtikelIstBlockiert = drA("Artikel_blockieren")
+                        VKIstBlockiert = drA("VK_blockieren")
                         WarengruppeIstBlockiert = drA("Warengruppe_Blockieren")
                         MatchcodeIstBlockiert = drA("Matchcode_blockieren")
                         Return True
@@ -549,8 +550,10 @@ Partial Public Module modArtikel
                     oCmd.ExecuteNonQuery()
                 End If
             End If
-            ArtikelIstBlockiert = drA("VK_blockieren")
-            VKIstBlockiert = drA("Artikel_blockieren")
+            ArtikelIstBlockiert = drA("Artikel_blockieren")
+            VKIstBlockiert = drA("VK_blockieren")
+            WarengruppeIstBlockiert = drA("Warengruppe_Blockieren")
+            MatchcodeIstBlockiert = drA("Matchcode_blockieren")
             drA = Nothing
 
         End If

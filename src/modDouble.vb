@@ -25,9 +25,8 @@ Public Module modDouble
             NumStart = NumEnd + 1
             'Start der Zahlenfolge suchen
 TestStart:
-            ' Both searches stop one short of Len, so a number that starts in the last
-            ' character is not found. For example, "ab5" gives 0.
-            If NumStart < Len(NumStr) Then
+            ' Both searches run up to the last character, so "ab5" gives 5.
+            If NumStart <= Len(NumStr) Then
                 If Mid(NumStr, NumStart, 1) > "9" Then
                     NumStart = NumStart + 1
                     GoTo TestStart
@@ -38,10 +37,10 @@ TestStart:
                 End If
             End If
             'Ende der Zahlenfolge suchen
-            If NumStart < Len(NumStr) Then
+            If NumStart <= Len(NumStr) Then
                 NumEnd = NumStart
 TestEnd:
-                If NumEnd < Len(NumStr) Then
+                If NumEnd <= Len(NumStr) Then
                     If InStr("1234567890,.", Mid(NumStr, NumEnd, 1)) > 0 Then
                         NumEnd = NumEnd + 1
                         GoTo TestEnd
@@ -62,7 +61,7 @@ TestEnd:
 
     '   Function MAXIMUM()
     '      gibt für zwei übergebene Werte den größeren zurück
-    Public Function Maximum(ByVal W1 As VariantType, ByVal W2 As VariantType) As VariantType
+    Public Function Maximum(ByVal W1 As Object, ByVal W2 As Object) As Object
         If W1 >= W2 Then
             Return W1
         Else
@@ -72,7 +71,7 @@ TestEnd:
 
     '   Function MINIMUM()
     '      gibt für zwei übergebene Werte den kleineren zurück
-    Public Function Minimum(ByVal W1 As VariantType, ByVal W2 As VariantType) As VariantType
+    Public Function Minimum(ByVal W1 As Object, ByVal W2 As Object) As Object
         If W1 <= W2 Then
             Return W1
         Else

@@ -120,6 +120,7 @@ Partial Public Module modString
         Catch ex As Exception
             '--- wenn die Datei nicht geladen werden kann, dann eben nicht
         End Try
+        WC.Dispose()
     End Sub
 
     ''' <summary>
@@ -608,7 +609,7 @@ Partial Public Module modString
             PruefZiffer = 10 - ((Check * 3) + GEE) Mod 10
             If PruefZiffer = 10 Then PruefZiffer = 0
 
-            If Len(NR) = 13 And PruefZiffer = Val(Right(NR, 1)) Then
+            If (Len(NR) = 13 Or Len(NR) = 8) And PruefZiffer = Val(Right(NR, 1)) Then
                 EAN_Ok = True
             Else
                 EAN_Ok = False

@@ -44,7 +44,11 @@ Public Class KatalogTests
     Public Sub Libri()
         Assert.True(Suchen(New clsLibriApi With {.WebLogin = "buchladen", .WebPwd = "libri-geheim"}, "9783980123426"))
         ArtikelPruefen("9783980123426", "Sternenhimmel für Kinder", "Sommer, Jan", "Mondlicht Verlag", 14, 2)
-        Assert.False(Suchen(New clsLibriApi With {.WebLogin = "buchladen", .WebPwd = "falsch"}, "9783980123426"))
+        Dim Api As New clsLibriApi With {.WebLogin = "buchladen", .WebPwd = "falsch"}
+        Assert.False(Suchen(Api, "9783980123426"))
+        ' The same object logs in with the next account, as clsCDBib does for its next account row.
+        Api.WebPwd = "libri-geheim"
+        Assert.True(Suchen(Api, "9783980123426"))
     End Sub
 
     <Fact>
@@ -52,7 +56,10 @@ Public Class KatalogTests
         Assert.True(Suchen(New clsLIBRIKOEAPI With {.WebLogin = "koenemann", .WebPwd = "koe-geheim"}, "9783980123419"))
         ArtikelPruefen("9783980123419", "Die Kunst des Brotbackens", "Meier, Lisa", "Ofenbuch Verlag", 24.9, 2)
         Assert.Equal(1, CInt(S.Wert("SELECT COUNT(*) FROM Artikel_EAN WHERE EAN = '9783980123990'")))
-        Assert.False(Suchen(New clsLIBRIKOEAPI With {.WebLogin = "koenemann", .WebPwd = "falsch"}, "9783980123419"))
+        Dim Api As New clsLIBRIKOEAPI With {.WebLogin = "koenemann", .WebPwd = "falsch"}
+        Assert.False(Suchen(Api, "9783980123419"))
+        Api.WebPwd = "koe-geheim"
+        Assert.True(Suchen(Api, "9783980123419"))
     End Sub
 
     <Fact>
@@ -68,5 +75,13 @@ Public Class KatalogTests
         Assert.True(Suchen(New clsUmbreitAPI With {.WebLogin = "buchladen", .WebPwd = "umbreit-geheim"}, "9783980123440"))
         ArtikelPruefen("9783980123440", "Vergriffene Wege", "Alt, Otto", "Mondlicht Verlag", 9.95, 2)
         Assert.False(Suchen(New clsUmbreitAPI With {.WebLogin = "buchladen", .WebPwd = "falsch"}, "9783980123440"))
+        ' An unreachable service gives no hit.
+        Dim Einstellungen = CType(GetType(clsCDBib).Assembly.GetType("LiBraSBiblio.My.MySettings").GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)
+        Einstellungen("LiBraSBiblio_Umbreit_BaseUrl") = "http://127.0.0.1:9/umbreit/"
+        Try
+            Assert.False(Suchen(New clsUmbreitAPI With {.WebLogin = "buchladen", .WebPwd = "umbreit-geheim"}, "9783980123440"))
+        Finally
+            Einstellungen("LiBraSBiblio_Umbreit_BaseUrl") = S.Basis & "/umbreit/"
+        End Try
     End Sub
 End Class

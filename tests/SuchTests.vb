@@ -63,9 +63,9 @@ Public Class SuchTests
     Public Sub CoverVomVLBUndAusBase64()
         Dim B = Bib()
         File.Delete(S.CoverPfad & "9783980123426.jpg")
-        B.DownloadPicture_VLB("978-3-98012342-6")
+        Assert.True(B.DownloadPicture_VLB("978-3-98012342-6"))
         Assert.True(File.Exists(S.CoverPfad & "9783980123426.jpg"))
-        B.DownloadPicture_VLB("9783161484100")
+        Assert.False(B.DownloadPicture_VLB("9783161484100"))
         Assert.False(File.Exists(S.CoverPfad & "9783161484100.jpg"))
         Dim Bild = Convert.ToBase64String(File.ReadAllBytes(S.CoverPfad & "9783980123426.jpg"))
         Assert.Equal(S.CoverPfad & "B64.jpg", clsCDBib.Base64ToImage_Libri(Bild, S.CoverPfad, "B64"))
@@ -94,6 +94,30 @@ Public Class SuchTests
         Assert.Equal("Ofen & Mond Gruppe", CStr(S.Wert("SELECT Verlag FROM Artikel WHERE ISBN = '9783980123419'")))
         ' A prefix row without a prefix is skipped: the title keeps its own publisher.
         Assert.Equal("Mondlicht Verlag", CStr(S.Wert("SELECT Verlag FROM Artikel WHERE ISBN = '9780140422955'")))
+    End Sub
+
+    <Fact>
+    Public Sub EigeneNummerGesperrterArtikelUndISBNGliederung()
+        ' The shop's own article number equals the EAN, the ISBN is stored hyphenated by its
+        ' publisher number, and the catalogue's supplier becomes the main supplier.
+        S.Ausfuehren("DELETE FROM Artikel WHERE ISBN = '9780140422955'")
+        S.Ausfuehren("INSERT INTO Artikel (Artikelnummer, Artikelart, Bezeichnung, EigeneArtikelNummer, VK, MWST) VALUES ('E0000001', 1, 'Meeresgedichte', '9780140422955', 5, 1)")
+        S.Ausfuehren("INSERT INTO Vorgaben (Feldname, Wert) VALUES ('Artikel_ISBNOhneStricheSpeichern', '0')")
+        S.Ausfuehren("INSERT INTO VerlagsNummern (VerlagsNr, LandKZLänge) VALUES ('014', 1)")
+        Try
+            Bib().SEARCH_ISBN("9780140422955")
+            Dim Id = CInt(S.Wert("SELECT Artikelident FROM Artikel WHERE Artikelnummer = 'E0000001'"))
+            Assert.Equal("978-0-14-042295-5", CStr(S.Wert("SELECT ISBN_Text FROM Artikel WHERE Artikelident = " & Id)))
+            Assert.Equal(1, CInt(S.Wert("SELECT COUNT(*) FROM [Artikel Einkauf] WHERE Artikelident = " & Id & " AND Hauptlieferant <> 0")))
+            ' A blocked article keeps its data.
+            S.Ausfuehren("UPDATE Artikel SET VK = 1, Artikel_blockieren = 1 WHERE Artikelident = " & Id)
+            Bib().SEARCH_ISBN("9780140422955")
+            Assert.Equal(1.0, CDbl(S.Wert("SELECT VK FROM Artikel WHERE Artikelident = " & Id)), 2)
+        Finally
+            S.Ausfuehren("DELETE FROM Vorgaben WHERE Feldname = 'Artikel_ISBNOhneStricheSpeichern'")
+            S.Ausfuehren("DELETE FROM VerlagsNummern WHERE VerlagsNr = '014'")
+            S.Ausfuehren("DELETE FROM Artikel WHERE Artikelnummer = 'E0000001'")
+        End Try
     End Sub
 
     <Fact>
@@ -155,6 +179,7 @@ Public Class SuchTests
             Assert.True(A.LoadFromDatabase(3, 80000, ""))
             Assert.Equal("Libri GmbH", A.Name1)
             A.Telefon = "0611 1234"
+            A.VerlagsStammNr = "978-0-99"
             A.SaveToDatabase()
             Dim N As New clsLibraSBaseAdresse
             Assert.False(N.LoadFromDatabase(3, 90001, ""))
@@ -164,6 +189,7 @@ Public Class SuchTests
             Assert.Equal(New String() {}, M.Texte.ToArray())
         End Using
         Assert.Equal("0611 1234", CStr(S.Wert("SELECT Telefon FROM Adressen WHERE Gruppe = 3 AND Nummer = 80000")))
+        Assert.Equal("978-0-99", CStr(S.Wert("SELECT VerlagsStammNr FROM Adressen WHERE Gruppe = 3 AND Nummer = 80000")))
         Assert.Equal("Neuverlag", CStr(S.Wert("SELECT Name1 FROM Adressen WHERE Gruppe = 3 AND Nummer = 90001")))
     End Sub
 End Class

@@ -322,7 +322,6 @@ CREATE TABLE Adressen (
     UserDefTelefonBezeichnung varchar(20) NULL,
     VNAusAdresse bit NULL DEFAULT 0,
     VVAAuslieferung bit NULL DEFAULT 0,
-    VerkehrsStammNr varchar(100) NULL,
     Verlagsauslieferung varchar(30) NULL,
     VersandBedingung tinyint NULL DEFAULT 0,
     Versandart varchar(3) NULL,
