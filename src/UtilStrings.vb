@@ -115,7 +115,7 @@ L0:
     Public Function getPropertyName(ByVal str As String) As String
 
         Dim strTemp As String = ""
-        Dim i, j As Integer
+        Dim i As Integer
 
         ' str must not be Nothing. The result is the text after the last ';' that has text behind
         ' it: "a;b;c" gives "c", "a;b;" gives "b", and text without ';' comes back unchanged.

@@ -13,7 +13,7 @@ Public Class clsEAN
     Public Function EAN_Ok(ByVal NR As String, ByRef SollCheck As String) As Boolean
         Dim lngQS_UPC, lngQS_ANDERE, lngQS As Integer
         Dim i As Byte
-        Dim strZiff As String, lngSollCheck As Integer
+        Dim strZiff As String
         Dim blnSuccess As Boolean
         blnSuccess = False
         ' Spaces inside the number are not removed, so they fail the digit test below.
@@ -158,7 +158,7 @@ Public Class clsEAN
     ''' character without hyphens to equal the check it returns.
     ''' </summary>
     Public Function ISSN_Ok(ByVal NR As String, ByRef sollPrüfziffer As String) As Boolean
-        Dim s As String, erg As Boolean, ExtNR As String
+        Dim erg As Boolean, ExtNR As String
         Dim Check As String
         Check = ""
         If NR <> "" Then
@@ -192,7 +192,7 @@ Public Class clsEAN
     ''' unchanged.
     ''' </summary>
     Public Function Make_ISSN_Format(ByVal NR As String, Optional ByVal result As String = "") As String
-        Dim ExtNr As String, prüf As String, Ergebnis As String
+        Dim ExtNr As String, Ergebnis As String
         Dim sollPrüfziffer As String
         sollPrüfziffer = ""
         Ergebnis = ""
