@@ -128,10 +128,10 @@ Public Class clsCDBib
 
                 objVLB.ProgID = ProgID
                 objVLB.LieferantNr = CInt(objlief.Item("Lieferantnr"))
-                objVLB.CDDB = CStr(objlief.Item("CDDB").ToString)
-                objVLB.CDLogin = CStr(objlief.Item("login").ToString)
-                objVLB.CDPwd = CStr(objlief.Item("Pwd").ToString)
-                objVLB.CDPfad = CStr(objlief.Item("PfadZuCD").ToString)
+                objVLB.CDDB = objlief.Item("CDDB").ToString
+                objVLB.CDLogin = objlief.Item("login").ToString
+                objVLB.CDPwd = objlief.Item("Pwd").ToString
+                objVLB.CDPfad = objlief.Item("PfadZuCD").ToString
 
                 objVLB.OpenDatabase()
                 ' The loop stops at the first supplier row whose check returns True, and later
@@ -278,16 +278,16 @@ Public Class clsCDBib
                 Try
                     ' Nz turns NULL into "0", and text that CDbl cannot read falls back to 0. A
                     ' missing or unreadable surcharge therefore leaves VKAufschlag at 0.
-                    objVLB.VKAufschlag = CDbl(Nz(objlief.Item("VKImportProzZuschlag"), CStr(0)))
+                    objVLB.VKAufschlag = CDbl(Nz(objlief.Item("VKImportProzZuschlag"), "0"))
                 Catch ex As Exception
                     objVLB.VKAufschlag = 0
                 End Try
 
                 objVLB.LieferantNr = CInt(objlief.Item("Lieferantnr"))
-                objVLB.CDDB = CStr(objlief.Item("CDDB").ToString)
-                objVLB.CDLogin = CStr(objlief.Item("login").ToString)
-                objVLB.CDPwd = CStr(objlief.Item("Pwd").ToString)
-                objVLB.CDPfad = CStr(objlief.Item("PfadZuCD").ToString)
+                objVLB.CDDB = objlief.Item("CDDB").ToString
+                objVLB.CDLogin = objlief.Item("login").ToString
+                objVLB.CDPwd = objlief.Item("Pwd").ToString
+                objVLB.CDPfad = objlief.Item("PfadZuCD").ToString
 
                 objVLB.OpenDatabase()
                 ' In name-only mode the method returns with the answer of the first supplier row,
@@ -363,16 +363,16 @@ Public Class clsCDBib
                 objlief = dtLief.Tables(0).Rows(i)
 
                 Try
-                    objKNV.VKAufschlag = CDbl(Nz(objlief.Item("VKImportProzZuschlag"), CStr(0)))
+                    objKNV.VKAufschlag = CDbl(Nz(objlief.Item("VKImportProzZuschlag"), "0"))
                 Catch ex As Exception
                     objKNV.VKAufschlag = 0
                 End Try
 
                 objKNV.LieferantNr = CInt(objlief.Item("Lieferantnr"))
-                objKNV.CDDB = CStr(objlief.Item("CDDB").ToString)
-                objKNV.Verkehrsnummer = CStr(objlief.Item("vkn").ToString)
-                objKNV.WebLogin = CStr(objlief.Item("login").ToString)
-                objKNV.WebPwd = CStr(objlief.Item("pwd").ToString)
+                objKNV.CDDB = objlief.Item("CDDB").ToString
+                objKNV.Verkehrsnummer = objlief.Item("vkn").ToString
+                objKNV.WebLogin = objlief.Item("login").ToString
+                objKNV.WebPwd = objlief.Item("pwd").ToString
 
                 objKNV.OpenDatabase()
                 If nurVerlagsnameAbrufen = True Then
@@ -445,9 +445,9 @@ Public Class clsCDBib
 
                 ' No surcharge is read from the row here, unlike in the other lookups.
                 objUmbreit.LieferantNr = CInt(objlief.Item("Lieferantnr"))
-                objUmbreit.CDDB = CStr(objlief.Item("CDDB").ToString)
-                objUmbreit.WebLogin = CStr(objlief.Item("login").ToString)
-                objUmbreit.WebPwd = CStr(objlief.Item("pwd").ToString)
+                objUmbreit.CDDB = objlief.Item("CDDB").ToString
+                objUmbreit.WebLogin = objlief.Item("login").ToString
+                objUmbreit.WebPwd = objlief.Item("pwd").ToString
 
                 objUmbreit.OpenDatabase()
                 If nurVerlagsnameAbrufen = True Then
@@ -515,15 +515,15 @@ Public Class clsCDBib
                 objlief = dtLief.Tables(0).Rows(i)
 
                 Try
-                    objLibri.VKAufschlag = CDbl(Nz(objlief.Item("VKImportProzZuschlag"), CStr(0)))
+                    objLibri.VKAufschlag = CDbl(Nz(objlief.Item("VKImportProzZuschlag"), "0"))
                 Catch ex As Exception
                     objLibri.VKAufschlag = 0
                 End Try
 
                 objLibri.LieferantNr = CInt(objlief.Item("Lieferantnr"))
-                objLibri.WebDB = CStr(objlief.Item("CDDB").ToString)
-                objLibri.WebLogin = CStr(objlief.Item("login").ToString)
-                objLibri.WebPwd = CStr(objlief.Item("Pwd").ToString)
+                objLibri.WebDB = objlief.Item("CDDB").ToString
+                objLibri.WebLogin = objlief.Item("login").ToString
+                objLibri.WebPwd = objlief.Item("Pwd").ToString
 
                 ' The name lookup and the search run only when OpenDatabase reports success.
                 ' CloseDatabase is called for every row either way.
@@ -592,15 +592,15 @@ Public Class clsCDBib
                 objlief = dtLief.Tables(0).Rows(i)
 
                 Try
-                    objKOE.VKAufschlag = CDbl(Nz(objlief.Item("VKImportProzZuschlag"), CStr(0)))
+                    objKOE.VKAufschlag = CDbl(Nz(objlief.Item("VKImportProzZuschlag"), "0"))
                 Catch ex As Exception
                     objKOE.VKAufschlag = 0
                 End Try
 
                 objKOE.LieferantNr = CInt(objlief.Item("Lieferantnr"))
-                objKOE.CDDB = CStr(objlief.Item("CDDB").ToString)
-                objKOE.WebLogin = CStr(objlief.Item("login").ToString)
-                objKOE.WebPwd = CStr(objlief.Item("Pwd").ToString)
+                objKOE.CDDB = objlief.Item("CDDB").ToString
+                objKOE.WebLogin = objlief.Item("login").ToString
+                objKOE.WebPwd = objlief.Item("Pwd").ToString
 
                 objKOE.OpenDatabase()
                 If nurVerlagsnameAbrufen = True Then
@@ -682,15 +682,15 @@ Public Class clsCDBib
                         Dim objKoe As New clsLIBRIKOEAPI
 
                         Try
-                            objKoe.VKAufschlag = CDbl(Nz(objDetlief.Item("VKImportProzZuschlag"), CStr(0)))
+                            objKoe.VKAufschlag = CDbl(Nz(objDetlief.Item("VKImportProzZuschlag"), "0"))
                         Catch ex As Exception
                             objKoe.VKAufschlag = 0
                         End Try
                         objKoe.ProgID = ProgID
                         objKoe.LieferantNr = CInt(objDetlief.Item("Lieferantnr"))
-                        objKoe.WebDB = CStr(objDetlief.Item("CDDB").ToString)
-                        objKoe.WebLogin = CStr(objDetlief.Item("login").ToString)
-                        objKoe.WebPwd = CStr(objDetlief.Item("Pwd").ToString)
+                        objKoe.WebDB = objDetlief.Item("CDDB").ToString
+                        objKoe.WebLogin = objDetlief.Item("login").ToString
+                        objKoe.WebPwd = objDetlief.Item("Pwd").ToString
                         ' objADO holds lookup objects of different types. Each must derive from
                         ' clsBaseLiBraSArtikelImport for the cast at SearchISBN, and OpenDatabase
                         ' is called late-bound.
@@ -707,7 +707,7 @@ Public Class clsCDBib
                         Dim objLibri As New clsLibriApi
 
                         Try
-                            objLibri.VKAufschlag = CDbl(Nz(objDetlief.Item("VKImportProzZuschlag"), CStr(0)))
+                            objLibri.VKAufschlag = CDbl(Nz(objDetlief.Item("VKImportProzZuschlag"), "0"))
                         Catch ex As Exception
                             objLibri.VKAufschlag = 0
 
@@ -715,9 +715,9 @@ Public Class clsCDBib
 
                         objLibri.ProgID = ProgID
                         objLibri.LieferantNr = CInt(objDetlief.Item("Lieferantnr"))
-                        objLibri.WebDB = CStr(objDetlief.Item("CDDB").ToString)
-                        objLibri.WebLogin = CStr(objDetlief.Item("login").ToString)
-                        objLibri.WebPwd = CStr(objDetlief.Item("Pwd").ToString)
+                        objLibri.WebDB = objDetlief.Item("CDDB").ToString
+                        objLibri.WebLogin = objDetlief.Item("login").ToString
+                        objLibri.WebPwd = objDetlief.Item("Pwd").ToString
 
                         objADO.Add(objLibri)
                     Next
@@ -731,7 +731,7 @@ Public Class clsCDBib
                         Dim objKNV As New clsKNVAPI
 
                         Try
-                            objKNV.VKAufschlag = CDbl(Nz(objDetlief.Item("VKImportProzZuschlag"), CStr(0)))
+                            objKNV.VKAufschlag = CDbl(Nz(objDetlief.Item("VKImportProzZuschlag"), "0"))
                         Catch ex As Exception
                             objKNV.VKAufschlag = 0
 
@@ -739,10 +739,10 @@ Public Class clsCDBib
 
                         objKNV.ProgID = ProgID
                         objKNV.LieferantNr = CInt(objDetlief.Item("Lieferantnr"))
-                        objKNV.CDDB = CStr(objDetlief.Item("CDDB").ToString)
-                        objKNV.Verkehrsnummer = CStr(objDetlief.Item("vkn").ToString)
-                        objKNV.WebLogin = CStr(objDetlief.Item("login").ToString)
-                        objKNV.WebPwd = CStr(objDetlief.Item("pwd").ToString)
+                        objKNV.CDDB = objDetlief.Item("CDDB").ToString
+                        objKNV.Verkehrsnummer = objDetlief.Item("vkn").ToString
+                        objKNV.WebLogin = objDetlief.Item("login").ToString
+                        objKNV.WebPwd = objDetlief.Item("pwd").ToString
 
                         objADO.Add(objKNV)
                     Next
@@ -756,17 +756,17 @@ Public Class clsCDBib
                         Dim objVLB As New clsVLBAPI
                         objVLB.ProgID = ProgID
                         Try
-                            objVLB.VKAufschlag = CDbl(Nz(objDetlief.Item("VKImportProzZuschlag"), CStr(0)))
+                            objVLB.VKAufschlag = CDbl(Nz(objDetlief.Item("VKImportProzZuschlag"), "0"))
                         Catch ex As Exception
                             objVLB.VKAufschlag = 0
 
                         End Try
 
                         objVLB.LieferantNr = CInt(objDetlief.Item("Lieferantnr"))
-                        objVLB.CDDB = CStr(objDetlief.Item("CDDB").ToString)
-                        objVLB.CDLogin = CStr(objDetlief.Item("login").ToString)
-                        objVLB.CDPwd = CStr(objDetlief.Item("Pwd").ToString)
-                        objVLB.CDPfad = CStr(objDetlief.Item("PfadZuCD").ToString)
+                        objVLB.CDDB = objDetlief.Item("CDDB").ToString
+                        objVLB.CDLogin = objDetlief.Item("login").ToString
+                        objVLB.CDPwd = objDetlief.Item("Pwd").ToString
+                        objVLB.CDPfad = objDetlief.Item("PfadZuCD").ToString
                         objADO.Add(objVLB)
                     Next
                 Case 5
@@ -778,16 +778,16 @@ Public Class clsCDBib
 
                         Dim objUmbreit As New clsUmbreitAPI
                         Try
-                            objUmbreit.VKAufschlag = CDbl(Nz(objDetlief.Item("VKImportProzZuschlag"), CStr(0)))
+                            objUmbreit.VKAufschlag = CDbl(Nz(objDetlief.Item("VKImportProzZuschlag"), "0"))
                         Catch ex As Exception
                             objUmbreit.VKAufschlag = 0
                         End Try
 
                         objUmbreit.ProgID = ProgID
                         objUmbreit.LieferantNr = CInt(objDetlief.Item("Lieferantnr"))
-                        objUmbreit.WebDB = CStr(objDetlief.Item("CDDB").ToString)
-                        objUmbreit.WebLogin = CStr(objDetlief.Item("login").ToString)
-                        objUmbreit.WebPwd = CStr(objDetlief.Item("Pwd").ToString)
+                        objUmbreit.WebDB = objDetlief.Item("CDDB").ToString
+                        objUmbreit.WebLogin = objDetlief.Item("login").ToString
+                        objUmbreit.WebPwd = objDetlief.Item("Pwd").ToString
 
                         objADO.Add(objUmbreit)
                     Next
