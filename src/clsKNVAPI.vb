@@ -9,7 +9,7 @@ Public Class clsKNVAPI
     Inherits clsBaseLiBraSArtikelImport
 #Region "KNV Webservice"
     ' Webservice Proxy
-    Public kNVwEB As KNVWebserviceV2.KNVWebServicePortTypeClient
+    Public KNVWeb As KNVWebserviceV2.KNVWebServicePortTypeClient
     Private strLine As String
     ' Zugangsdaten KNV Webservice
     Private objSession As String
@@ -30,8 +30,8 @@ Public Class clsKNVAPI
     Private intCounterDatenuebernahme As Integer = 0
     Public Sub New()
 
-        kNVwEB = New KNVWebserviceV2.KNVWebServicePortTypeClient(getBinding(), getEndpoint())
-        Dim bb As BasicHttpBinding = CType(kNVwEB.Endpoint.Binding, BasicHttpBinding)
+        KNVWeb = New KNVWebserviceV2.KNVWebServicePortTypeClient(getBinding(), getEndpoint())
+        Dim bb As BasicHttpBinding = CType(KNVWeb.Endpoint.Binding, BasicHttpBinding)
         ' 10 * 1024 * 1024 = 10,485,760 bytes. With buffered transfer WCF requires MaxBufferSize
         ' to equal MaxReceivedMessageSize, so change both together.
         bb.MaxBufferPoolSize = 10 * 1024 * 1024
@@ -44,7 +44,7 @@ Public Class clsKNVAPI
         bb.ReaderQuotas.MaxNameTableCharCount = 16384
         ' BasicHttpBinding rejects an https address unless the security mode is Transport, and an
         ' http address unless it is None.
-        bb.Security.Mode = If(kNVwEB.Endpoint.Address.Uri.Scheme = "https", BasicHttpSecurityMode.Transport, BasicHttpSecurityMode.None)
+        bb.Security.Mode = If(KNVWeb.Endpoint.Address.Uri.Scheme = "https", BasicHttpSecurityMode.Transport, BasicHttpSecurityMode.None)
         bb.CloseTimeout = New TimeSpan(0, 1, 0)
         bb.OpenTimeout = New TimeSpan(0, 1, 0)
         bb.ReceiveTimeout = New TimeSpan(0, 10, 0)
@@ -60,13 +60,11 @@ Public Class clsKNVAPI
     ''' to configure it.
     ''' </summary>
     Private Function getBinding() As ServiceModel.Channels.Binding
-        Dim bb As New BasicHttpBinding
-        Return bb
+        Return New BasicHttpBinding
     End Function
 
     Private Function getEndpoint() As EndpointAddress
-        Dim eP As New EndpointAddress(My.Settings.LiBraSBiblio_KNV_Endpoint)
-        Return eP
+        Return New EndpointAddress(My.Settings.LiBraSBiblio_KNV_Endpoint)
     End Function
     ''' <summary>
     ''' Order, query or cancellation for one title with explicit credentials. Returns
@@ -74,20 +72,20 @@ Public Class clsKNVAPI
     ''' space, unlike the other overload.
     ''' </summary>
     Public Function StartQuickOla(ByVal VKN As String, ByVal Benutzer As String, ByVal PassWort As String, ByVal ISBN As String, ByVal Menge As Integer, ByVal Art As String, Optional ByVal AbholerName As String = " ", Optional ByVal UnterVerkehrsNr As String = " ", Optional ByVal Bestellzeichen As String = " ", Optional ByVal Abteilung As String = " ") As String
-        Dim WScalll As New KNVWebserviceV2.WSCallRequest
-        WScalll.OLA = New KNVWebserviceV2.OLAParamType
+        Dim WSCallAnfrage As New KNVWebserviceV2.WSCallRequest
+        WSCallAnfrage.OLA = New KNVWebserviceV2.OLAParamType
         ' Maps the caller's words to the service's: "Anfrage" to "Abfrage" and "Storno" to
         ' "Bestellstorno". Any other value becomes a query, so an unknown Art never places an
         ' order.
         If (Art = "Bestellung") Then
-            WScalll.OLA.Art = "Bestellung"
+            WSCallAnfrage.OLA.Art = "Bestellung"
         ElseIf (Art = "Anfrage") Then
-            WScalll.OLA.Art = "Abfrage"
+            WSCallAnfrage.OLA.Art = "Abfrage"
         ElseIf (Art = "Storno") Then
-            WScalll.OLA.Art = "Bestellstorno"
+            WSCallAnfrage.OLA.Art = "Bestellstorno"
 
         Else
-            WScalll.OLA.Art = "Abfrage"
+            WSCallAnfrage.OLA.Art = "Abfrage"
         End If
         Dim OLAErgebnis As String = Nothing
         Dim LoginInfo As New KNVWebserviceV2.LoginInfoType
@@ -96,14 +94,14 @@ Public Class clsKNVAPI
         LoginInfo.Passwort = PassWort
         LoginInfo.VKN = VKN
         LoginInfo.Zusatzinfo = "HEUREKA"
-        WScalll.LoginInfo = LoginInfo
+        WSCallAnfrage.LoginInfo = LoginInfo
         ' No SessionID is sent, so this call logs in with its own credentials and ends its session
         ' itself, independent of objSession.
-        WScalll.Logout = "Yes"
-        WScalll.OLA.OLAItem = New KNVWebserviceV2.OLACallRecordType() {New KNVWebserviceV2.OLACallRecordType}
-        With WScalll.OLA.OLAItem(0)
+        WSCallAnfrage.Logout = "Yes"
+        WSCallAnfrage.OLA.OLAItem = New KNVWebserviceV2.OLACallRecordType() {New KNVWebserviceV2.OLACallRecordType}
+        With WSCallAnfrage.OLA.OLAItem(0)
             .Menge = Menge
-            If WScalll.OLA.Art = "Abfrage" Then
+            If WSCallAnfrage.OLA.Art = "Abfrage" Then
                 .MengeSpecified = False
             Else
                 .MengeSpecified = True
@@ -133,7 +131,7 @@ Public Class clsKNVAPI
             .MengeSpecified = True
         End With
         Try
-            Dim OlaResponse As KNVWebserviceV2.WSCallResponse = kNVwEB.WSCall(WScalll)
+            Dim OlaResponse As KNVWebserviceV2.WSCallResponse = KNVWeb.WSCall(WSCallAnfrage)
             If OlaResponse Is Nothing Then
                 OLAErgebnis = ""
             Else
@@ -162,7 +160,7 @@ Public Class clsKNVAPI
         Dim loginInfo As New KNVWebserviceV2.LoginInfoType
         ' The test branch applies only if the endpoint address contains "test". The address from
         ' getEndpoint does not, so the stored WebLogin, WebPwd and Verkehrsnummer are used.
-        If kNVwEB.Endpoint.Address.ToString.Contains("test") Then
+        If KNVWeb.Endpoint.Address.ToString.Contains("test") Then
             loginInfo.Benutzer = "gast"
             loginInfo.Passwort = "<TEST_PASSWORD>"
             loginInfo.VKN = "<TEST_VKN>"
@@ -180,26 +178,26 @@ Public Class clsKNVAPI
     ''' On failure the result is an empty OLAResponseType rather than Nothing.
     ''' </summary>
     Public Function StartQuickOla(ByVal ISBN As String, ByVal Menge As Integer, ByVal Art As String, Optional ByVal Nummerntyp As String = "ISBN", Optional ByVal AbholerName As String = "", Optional ByVal UnterVerkehrsNr As String = "", Optional ByVal Bestellzeichen As String = "", Optional ByVal Abteilung As String = "", Optional ByVal Vormerken As Boolean = False) As KNVWebserviceV2.OLAResponseType
-        Dim WScalll As New KNVWebserviceV2.WSCallRequest
-        WScalll.OLA = New KNVWebserviceV2.OLAParamType
+        Dim WSCallAnfrage As New KNVWebserviceV2.WSCallRequest
+        WSCallAnfrage.OLA = New KNVWebserviceV2.OLAParamType
         If (Art = "Bestellung") Then
-            WScalll.OLA.Art = "Bestellung"
+            WSCallAnfrage.OLA.Art = "Bestellung"
         ElseIf (Art = "Anfrage") Then
-            WScalll.OLA.Art = "Abfrage"
+            WSCallAnfrage.OLA.Art = "Abfrage"
         ElseIf (Art = "Storno") Then
-            WScalll.OLA.Art = "Bestellstorno"
+            WSCallAnfrage.OLA.Art = "Bestellstorno"
 
         Else
-            WScalll.OLA.Art = "Abfrage"
+            WSCallAnfrage.OLA.Art = "Abfrage"
         End If
         Dim OLAErgebnis As KNVWebserviceV2.OLAResponseType = Nothing
 
-        WScalll.LoginInfo = getLoginInfoType()
-        WScalll.Logout = "Yes"
-        WScalll.OLA.OLAItem = New KNVWebserviceV2.OLACallRecordType() {New KNVWebserviceV2.OLACallRecordType}
-        With WScalll.OLA.OLAItem(0)
+        WSCallAnfrage.LoginInfo = getLoginInfoType()
+        WSCallAnfrage.Logout = "Yes"
+        WSCallAnfrage.OLA.OLAItem = New KNVWebserviceV2.OLACallRecordType() {New KNVWebserviceV2.OLACallRecordType}
+        With WSCallAnfrage.OLA.OLAItem(0)
             .Menge = Menge
-            If WScalll.OLA.Art = "Abfrage" Then
+            If WSCallAnfrage.OLA.Art = "Abfrage" Then
                 .MengeSpecified = False
             Else
                 .MengeSpecified = True
@@ -234,7 +232,7 @@ Public Class clsKNVAPI
             .MengeSpecified = True
         End With
         Try
-            OLAErgebnis = kNVwEB.WSCall(WScalll).OLAResponse
+            OLAErgebnis = KNVWeb.WSCall(WSCallAnfrage).OLAResponse
 
         Catch excCurr As Exception
             GefundeneTitel = Nothing
@@ -244,7 +242,7 @@ Public Class clsKNVAPI
         Return OLAErgebnis
     End Function
     Public Function getArtikelViaISBN(ISBN As String) As clsBaseLiBraSArtikel
-        Dim WScalll As New KNVWebserviceV2.WSCallRequest
+        Dim WSCallAnfrage As New KNVWebserviceV2.WSCallRequest
         Dim Sortierung(2) As KNVWebserviceV2.SortierungType
         Sortierung(0) = New KNVWebserviceV2.SortierungType
         Sortierung(1) = New KNVWebserviceV2.SortierungType
@@ -280,23 +278,23 @@ Public Class clsKNVAPI
                 End If
                 Datenbanken(0) = "KNV"
 
-                WScalll.SessionID = objSession
-                WScalll.Suchen = New KNVWebserviceV2.QueryParamType
-                WScalll.Suchen.Datenbank = Datenbanken
-                WScalll.Suchen.Suche = SuchTermFeld
-                WScalll.Suchen.Sortierung = Sortierung
-                WScalll.Lesen = New KNVWebserviceV2.ReadParamType
-                WScalll.Lesen.NeueWarengruppen = getWarengruppe_NeuAlt()
-                WScalll.Lesen.Format = "KNVXML"
-                WScalll.Lesen.OhneDuplikate = True
+                WSCallAnfrage.SessionID = objSession
+                WSCallAnfrage.Suchen = New KNVWebserviceV2.QueryParamType
+                WSCallAnfrage.Suchen.Datenbank = Datenbanken
+                WSCallAnfrage.Suchen.Suche = SuchTermFeld
+                WSCallAnfrage.Suchen.Sortierung = Sortierung
+                WSCallAnfrage.Lesen = New KNVWebserviceV2.ReadParamType
+                WSCallAnfrage.Lesen.NeueWarengruppen = getWarengruppe_NeuAlt()
+                WSCallAnfrage.Lesen.Format = "KNVXML"
+                WSCallAnfrage.Lesen.OhneDuplikate = True
                 ' Only the first record is requested, so the sort order decides which title is
                 ' read.
-                WScalll.Lesen.SatzVon = 1
-                WScalll.Lesen.SatzBis = 1
-                WScalll.SessionID = objSession
+                WSCallAnfrage.Lesen.SatzVon = 1
+                WSCallAnfrage.Lesen.SatzBis = 1
+                WSCallAnfrage.SessionID = objSession
 
 
-                Dim GefundeneTitel As KNVWebserviceV2.WSCallResponse = (kNVwEB.WSCall(WScalll))
+                Dim GefundeneTitel As KNVWebserviceV2.WSCallResponse = KNVWeb.WSCall(WSCallAnfrage)
                 If GefundeneTitel.Suchergebnis.TrefferGesamt > 0 Then
                     intAnzahlGefunden = GefundeneTitel.Suchergebnis.TrefferGesamt
                     ' GefundeneDatenÜbernehmen reads the field, not this local, so the response
@@ -349,18 +347,18 @@ Public Class clsKNVAPI
 
     End Function
     Public Function KNV_WebService_login(ByVal VKNR As String, ByVal Benutzer As String, ByVal Passwort As String) As Boolean
-        Dim WScalll As New KNVWebserviceV2.WSCallRequest
+        Dim WSCallAnfrage As New KNVWebserviceV2.WSCallRequest
         ' An existing session is reused without contacting the service. Credentials always come
         ' from getLoginInfoType.
         If (objSession) <> "" Then
             Return True
         End If
-        WScalll.SessionID = ""
-        WScalll.LoginInfo = getLoginInfoType()
+        WSCallAnfrage.SessionID = ""
+        WSCallAnfrage.LoginInfo = getLoginInfoType()
         ' Logout "No" keeps the session open so later search calls can pass its SessionID.
-        WScalll.Logout = "No"
+        WSCallAnfrage.Logout = "No"
         Try
-            Dim OpenWSCallOutput = kNVwEB.WSCall(WScalll)
+            Dim OpenWSCallOutput = KNVWeb.WSCall(WSCallAnfrage)
             If (Not (OpenWSCallOutput.FehlerMeldung) Is Nothing) AndAlso (OpenWSCallOutput.FehlerMeldung.Fehlernummer > 0) Then
 
             End If
@@ -384,16 +382,16 @@ Public Class clsKNVAPI
 
     End Function
     Public Function KNV_WebService_logout(Optional ByVal forceLogout As Boolean = False) As Boolean
-        Dim WScalll As New KNVWebserviceV2.WSCallRequest
+        Dim WSCallAnfrage As New KNVWebserviceV2.WSCallRequest
         Dim OpenWSCallOutput As New KNVWebserviceV2.WSCallResponse
 
         Try
             If objSession Is Nothing OrElse (objSession) = "" Then objSession = ""
 
-            WScalll.Logout = "Yes"
-            WScalll.SessionID = objSession
+            WSCallAnfrage.Logout = "Yes"
+            WSCallAnfrage.SessionID = objSession
 
-            OpenWSCallOutput = kNVwEB.WSCall(WScalll)
+            OpenWSCallOutput = KNVWeb.WSCall(WSCallAnfrage)
 
             If OpenWSCallOutput IsNot Nothing Then
                 ' The session is dropped only when the service returns no SessionID or no response
@@ -441,7 +439,7 @@ Public Class clsKNVAPI
         If GefundeneTitel.Daten Is Nothing Then Exit Sub
         If GefundeneTitel.Daten.Datensaetze.Length = 0 Then Exit Sub
         Dim TypMDaten As Object
-        Dim mwst123 As TypMWSTArt
+        Dim mwstArtikel As TypMWSTArt
         Dim VKEuro As Double
         Dim PreisEURO As Double
         Dim blnFestpreis As Boolean
@@ -501,13 +499,13 @@ Public Class clsKNVAPI
                     End If
                     Select Case ParseOnix(TypMDaten, "ID=""33"">", "</Mwstknz>", "")
                         Case 2 ' Vollsatzsteuer aktiv
-                            mwst123 = TypMWSTArt.Voll
+                            mwstArtikel = TypMWSTArt.Voll
                         Case 1 ' Halbsatzsteuer aktiv
-                            mwst123 = TypMWSTArt.Halb
+                            mwstArtikel = TypMWSTArt.Halb
                         Case 0 ' keine Steuer
-                            mwst123 = TypMWSTArt.Ohne
+                            mwstArtikel = TypMWSTArt.Ohne
                         Case Else
-                            mwst123 = TypMWSTArt.NichtDefiniert
+                            mwstArtikel = TypMWSTArt.NichtDefiniert
                     End Select
                     blnFestpreis = ParseOnix(TypMDaten, "ID=""34"">", "</FPrKnz>", True) = "0"
                     ' Price, currency sign and VAT are written only for a nonzero price. Otherwise
@@ -515,7 +513,7 @@ Public Class clsKNVAPI
                     If VKEuro <> 0 Then
                         objCurArtikel.VK = VKEuro
                         objCurArtikel.WKZ = "€"
-                        objCurArtikel.MWST = mwst123
+                        objCurArtikel.MWST = mwstArtikel
                     End If
                     Als = ""
 
@@ -744,7 +742,7 @@ Public Class clsKNVAPI
     ''' filtered to HBILD and IBILD. Returns Nothing when login fails or the call throws.
     ''' </summary>
     Public Function KNV_Titel_Suchen(ISBN As String, Optional ByVal DB As String = "KNV") As KNVWebserviceV2.WSCallResponse
-        Dim WScalll As New KNVWebserviceV2.WSCallRequest
+        Dim WSCallAnfrage As New KNVWebserviceV2.WSCallRequest
         Dim Sortierung(2) As KNVWebserviceV2.SortierungType
         Sortierung(0) = New KNVWebserviceV2.SortierungType
         Sortierung(1) = New KNVWebserviceV2.SortierungType
@@ -777,27 +775,27 @@ Public Class clsKNVAPI
                 End If
                 Datenbanken(0) = DB
 
-                WScalll.SessionID = objSession
-                WScalll.Suchen = New KNVWebserviceV2.QueryParamType
-                WScalll.Suchen.Datenbank = Datenbanken
-                WScalll.Suchen.Suche = SuchTermFeld
-                WScalll.Suchen.Sortierung = Sortierung
-                WScalll.Lesen = New KNVWebserviceV2.ReadParamType
-                WScalll.Lesen.NeueWarengruppen = getWarengruppe_NeuAlt()
-                WScalll.Lesen.Format = "KNVXMLLangText"
-                WScalll.Lesen.OhneDuplikate = "1"
-                WScalll.Lesen.Handle = "KNVANFRAGE"
-                WScalll.Lesen.SatzVon = 1
-                WScalll.Lesen.SatzBis = 1
-                WScalll.Lesen.AuswahlMultimediaDaten = New KNVWebserviceV2.MultimediaParamType
-                WScalll.Lesen.AuswahlMultimediaDaten.mmDatenLiefern = "Ja"
+                WSCallAnfrage.SessionID = objSession
+                WSCallAnfrage.Suchen = New KNVWebserviceV2.QueryParamType
+                WSCallAnfrage.Suchen.Datenbank = Datenbanken
+                WSCallAnfrage.Suchen.Suche = SuchTermFeld
+                WSCallAnfrage.Suchen.Sortierung = Sortierung
+                WSCallAnfrage.Lesen = New KNVWebserviceV2.ReadParamType
+                WSCallAnfrage.Lesen.NeueWarengruppen = getWarengruppe_NeuAlt()
+                WSCallAnfrage.Lesen.Format = "KNVXMLLangText"
+                WSCallAnfrage.Lesen.OhneDuplikate = "1"
+                WSCallAnfrage.Lesen.Handle = "KNVANFRAGE"
+                WSCallAnfrage.Lesen.SatzVon = 1
+                WSCallAnfrage.Lesen.SatzBis = 1
+                WSCallAnfrage.Lesen.AuswahlMultimediaDaten = New KNVWebserviceV2.MultimediaParamType
+                WSCallAnfrage.Lesen.AuswahlMultimediaDaten.mmDatenLiefern = "Ja"
                 Dim mmFilter() As String = {"HBILD", "IBILD"}
 
-                WScalll.Lesen.AuswahlMultimediaDaten.mmTypFilter = mmFilter
-                WScalll.SessionID = objSession
+                WSCallAnfrage.Lesen.AuswahlMultimediaDaten.mmTypFilter = mmFilter
+                WSCallAnfrage.SessionID = objSession
 
 
-                Dim GefundeneTitel As KNVWebserviceV2.WSCallResponse = (kNVwEB.WSCall(WScalll))
+                Dim GefundeneTitel As KNVWebserviceV2.WSCallResponse = KNVWeb.WSCall(WSCallAnfrage)
                 Return GefundeneTitel
 
 

@@ -141,8 +141,7 @@ Public Class clsLIBRIKOEAPI
                     Dim Measure As String = nz(ParseOnix(GefundeneTitel.Data(0).Onix, "<measure><c093>08</c093>", "</measure>"), "")
                     GefundenerInhalt = ParseOnix(Measure, "<c094>", "</c094>")
                     Try
-                        Dim Double1 As Double = CDbl(GefundenerInhalt)
-                        GefundenerInhalt = Double1.ToString
+                        GefundenerInhalt = CDbl(GefundenerInhalt).ToString
                     Catch ex As Exception
                         GefundenerInhalt = "0"
                     End Try
@@ -215,12 +214,12 @@ Public Class clsLIBRIKOEAPI
 
         '  bsp stichwort test: (AU:Qualle) (VL:Links & Goose) 134114870 (NR:9783923805588) (SSO:CZ) (ST:97) (FS:GL)
         'SuchArt = Author, Verlag ,
-        Dim Cp As New Libri.XkatCallParam
+        Dim CallParameter As New Libri.XkatCallParam
         Dim Query As Libri.XkatQuery
         Dim CallResponse As New Libri.XkatCallResponse
         Query = New Libri.XkatQuery
         Dim GetDat As New Libri.XkatGetData
-        Dim GetDatenFelder(1) As Libri.XkatGetData
+        Dim GetDatFeld(1) As Libri.XkatGetData
         Try
             Dim StichWortQuery As String
             Select Case SuchArt
@@ -255,7 +254,7 @@ Public Class clsLIBRIKOEAPI
             Query.Kat = Katalog 'Hier Katlaog wählen
             Query.Statement = StichWortQuery 'S ICHTIG FÜR ZEITSCHRIFTENSUCHE
 
-            Cp.Qry = Query
+            CallParameter.Qry = Query
 
             GetDat.View = "DIHA" 'Detalis für ein oder mehrere Tietel (kurz, mittel und ganz lang)
             '04.11.2016 in LIBRISNR wird leer mitgegeben, wenn auch mit VIEW = DILN
@@ -269,12 +268,12 @@ Public Class clsLIBRIKOEAPI
 
             GetDat.HandleSpecified = False ' Wird für weesnlckrohnungen gebraucht
             GetDat.WebView = "S"
-            GetDatenFelder(1) = GetDat
+            GetDatFeld(1) = GetDat
 
-            Cp.Data = GetDatenFelder
-            Cp.SoapVersion = ApiVersion
-            Cp.SoapSession = SessionID
-            CallResponse = SoapClient.XkatCall(Cp)
+            CallParameter.Data = GetDatFeld
+            CallParameter.SoapVersion = ApiVersion
+            CallParameter.SoapSession = SessionID
+            CallResponse = SoapClient.XkatCall(CallParameter)
             Return CallResponse
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -359,16 +358,16 @@ Public Class clsLIBRIKOEAPI
         ' A1 arrives here as "1" and leaves as "2", A2 arrives as "2" and leaves as "1"; A0 ("3"),
         ' an empty value and any other code all end up as "1". The bundle positions below map the
         ' same codes directly, with A1 as Halb and A2 as Voll.
-        Dim str1 As String = GetDatenFelder("Mwst")
+        Dim strMWST_Type As String = GetDatenFelder("Mwst")
         'Umstellung - Änderung javascript 'LiBraSNeu'
-        If str1 = "1" Then
-            str1 = "2"
-        ElseIf str1 = "2" Then
-            str1 = "1"
+        If strMWST_Type = "1" Then
+            strMWST_Type = "2"
+        ElseIf strMWST_Type = "2" Then
+            strMWST_Type = "1"
         Else
-            str1 = "1"
+            strMWST_Type = "1"
         End If
-        objCurArtikel.MWST = CByte(str1)
+        objCurArtikel.MWST = CByte(strMWST_Type)
         ' Plu is read as a whole number of cents, e.g. "1999" gives 19.99. An empty or non-numeric
         ' value throws here.
         objCurArtikel.VK = GetDatenFelder("Preis") / 100

@@ -472,8 +472,7 @@ Public Class clsLibriApi
         Dim CurPos As Integer
         Dim tmpOnix As String
 
-        Dim xx As String
-        Dim zz As String
+        Dim strCode As String
         '<--BundleArtikel-Import
 
         strMWST_Type = GetDatenFelder("Mwst")
@@ -568,8 +567,7 @@ Public Class clsLibriApi
                 Do While strTemp <> ""
                     objBundleArt = New clsBundleArtikel
 
-                    xx = ParseOnix(strTemp, "<bp01>", "</bp01>")
-                    objBundleArt.ID = xx
+                    objBundleArt.ID = ParseOnix(strTemp, "<bp01>", "</bp01>")
                     objBundleArt.Artikelnummer = ParseOnix(strTemp, "<bp02>", "</bp02>")
                     objBundleArt.Titel = ParseOnix(strTemp, "<bp03>", "</bp03>")
                     objBundleArt.Anzahl = ParseOnix(strTemp, "<bp04>", "</bp04>")
@@ -597,8 +595,8 @@ Public Class clsLibriApi
 
                     ' An unknown bp05 keeps NichtDefiniert. An unknown bp12 leaves Leistungsart at
                     ' its default.
-                    zz = ParseOnix(strTemp, "<bp05>", "</bp05>")
-                    Select Case zz
+                    strCode = ParseOnix(strTemp, "<bp05>", "</bp05>")
+                    Select Case strCode
                         Case "A0"
                             TypMWST = TypMWSTArt.Ohne
                         Case "A1"
@@ -613,8 +611,8 @@ Public Class clsLibriApi
                     ' discount.
                     If strVKN = "" Then strVKN = "EUR"
 
-                    zz = ParseOnix(strTemp, "<bp12>", "</bp12>")
-                    Select Case zz
+                    strCode = ParseOnix(strTemp, "<bp12>", "</bp12>")
+                    Select Case strCode
                         Case "PHY"
                             objBundleArt.Leistungsart = BundleLeistungsArt.Warenlieferung
                         Case "GUT"
