@@ -135,7 +135,7 @@ Public Class clsUmbreitAPI
                 Return False
             End Try
 
-            gefundeneTitel = strDaten.Split(CChar(Chr(13)))
+            gefundeneTitel = strDaten.Split(Chr(13))
 
             lngAnzahlGefunde = CInt(nz(ParseOnix(strDaten, "Suchergebnis: ", "|", ""), "0"))
 
@@ -164,7 +164,7 @@ Public Class clsUmbreitAPI
             Exit Sub
         End If
 
-        strLine = gefundeneTitel(1).Split(CChar("|"))
+        strLine = gefundeneTitel(1).Split("|"c)
         If strLine.Length = 1 Then
             Exit Sub
         End If
@@ -199,13 +199,13 @@ Public Class clsUmbreitAPI
                     'Da handelt es sich um ein Bundle - da müssen vorher erstmal alle Daten abgeholt werden
                     objCurArtikel.ContainedBundleArtikel = New clsBundleCollection
 
-                    Dim bundle() As String = strLine(97).Split(CChar("^"))
+                    Dim bundle() As String = strLine(97).Split("^"c)
                     Dim basisTyp As clsBaseLiBraSArtikelImport.TypMWSTArt
 
                     Dim b As Integer
                     For b = 0 To bundle.Length - 1
                         If Not bundle(b) Is Nothing AndAlso bundle(b) <> "" Then
-                            Dim artikelBundle() As String = bundle(b).Split(CChar("°"))
+                            Dim artikelBundle() As String = bundle(b).Split("°"c)
 
                             Dim objB As New clsBundleArtikel
 
@@ -269,7 +269,7 @@ Public Class clsUmbreitAPI
         objCurArtikel.Schlagworte = New clsBaseCollection
 
         If mitBild = True Then
-            Dim strCover As String = nz(strLine(31).Split(CChar(";"))(0), "")
+            Dim strCover As String = nz(strLine(31).Split(";"c)(0), "")
 
             If Not strCover = "" Then
                 'Datei aus Internet holen
