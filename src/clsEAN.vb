@@ -228,8 +228,8 @@ Public Class clsEAN
         Dim Ean_ISBN As EZString = New EZString
         Dim strVerlagsNr As String
 
-        ' When WhichKey returns 2, the number is returned only without its hyphens.
-        If WhichKey(NR, False) = 2 Then
+        ' For an EAN_Nummer the number is returned only without its hyphens.
+        If WhichKey(NR, False) = EAN_Nummer Then
             Make_ISBN_Format = Replace(NR, "-", "")
         Else
             SQL_Strg.Value = NR

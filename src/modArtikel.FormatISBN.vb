@@ -10,7 +10,7 @@ Partial Public Module modArtikel
             Dim aKey As Long
             aKey = WhichKey(S, False)
 
-            If aKey = 4 Then
+            If aKey = EAN_mit_ISBN_Nummer Then
                 Dim [aS] As String
                 ' Recursively formats up to 13 characters after the three-character prefix.
                 [aS] = FormatISBN(Mid(S, 4, 13))

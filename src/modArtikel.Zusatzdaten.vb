@@ -246,7 +246,7 @@ Partial Public Module modArtikel
                     ' A new supplier in address group 3 is created only when no lookup found any
                     ' candidate and both the publisher name and the verkehrs number are known.
                     If Not Artikel.Verlag = "" And Not Artikel.VerlagsVKN = "" Then
-                        Dim lngNewAdrNr As Long = Adr_FreieNummerSuchen(3)
+                        Dim lngNewAdrNr As Long = Adr_FreieNummerSuchen(AdrGruppe_Lieferant)
                         If lngNewAdrNr > 0 Then
                             Try
                                 objComLieferantZuweisungen.CommandText = "INSERT INTO ADRESSEN (Gruppe, Nummer, Suchname, VerkehrsNr) Values(3, " & lngNewAdrNr & ", '" & Replace(Artikel.Verlag, "'", "''") & "', '" & Replace(Artikel.VerlagsVKN, "'", "''") & "')"

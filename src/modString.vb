@@ -632,9 +632,9 @@ Partial Public Module modString
         Dim kategorie As Integer = modArtikel.WhichKey(Nummer, False)
 
         S = Nummer
-        If kategorie = 4 Then
+        If kategorie = EAN_mit_ISBN_Nummer Then
             EAN_to_ISBN(S)
-        ElseIf kategorie <> 1 Then
+        ElseIf kategorie <> ISBN_Nummer Then
             Get_StammNr = ""
             Exit Function
         End If
