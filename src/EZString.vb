@@ -110,7 +110,7 @@ Public Class EZString
         'kommen nur numerische Werte vor
 
         '(nur nummerische Anteile inkr 999#-->1000!, die sich aber ueberlaufen erweitern, 005->0041000
-        'ABC in Ãberlauf, Ziffern in Ãberlauf
+        'ABC in Überlauf, Ziffern in Überlauf
         Dim S1, SDestEnd, Test As String, i, Le As Integer
 
         'Der Suffix verarbeiten (letzte Ziffern und auffuellen)
