@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports Xunit
 
-' Job 1 (connection), the settings in Vorgaben and the short-ISBN path of SEARCH_ISBN, on the
+' The connection, the settings in Vorgaben and the short-ISBN path of SEARCH_ISBN, on the
 ' SQL Server stand-in.
 <Collection("Shop")>
 Public Class DatenbankTests

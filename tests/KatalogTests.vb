@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Jobs 4 to 8: each catalogue class writes the title's article through SearchISBN, and a wrong
+' Each catalogue class writes the title's article through SearchISBN, and a wrong
 ' password gives no hit.
 <Collection("Shop")>
 Public Class KatalogTests

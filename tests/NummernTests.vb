@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Job 20: number check and format through clsEAN, FormatISBN and WhichKey. In the "Shop"
+' Number check and format through clsEAN, FormatISBN and WhichKey. In the "Shop"
 ' collection, because the format test empties the shared objActiveConnection.
 <Collection("Shop")>
 Public Class NummernTests

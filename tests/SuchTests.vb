@@ -1,8 +1,8 @@
 Imports System.IO
 Imports Xunit
 
-' Jobs 3 to 11, 13, 18 and 19 through clsCDBib as the host joins it, on both stand-ins (ProgID
-' EXAMPLE has one account row per catalogue).
+' The searches, price check, covers, supplier assignment and address record through clsCDBib
+' as the host joins it, on both stand-ins (ProgID EXAMPLE has one account row per catalogue).
 <Collection("Shop")>
 Public Class SuchTests
     Private ReadOnly S As Stellvertreter

@@ -1,9 +1,9 @@
 Imports System.Windows.Forms
 Imports Xunit
 
-' Jobs 12, 14, 15, 16 and 17.
+' KNV and VVA availability requests, the info window, Form2 and the CLR procedures.
 <Collection("Shop")>
-Public Class WeitereJobsTests
+Public Class OlaFensterUndProzedurenTests
     Private ReadOnly S As Stellvertreter
 
     Public Sub New(ByVal S As Stellvertreter)
